@@ -515,15 +515,12 @@ Partial Public Class frmSettingDetail
 
         srlSenser.BaudRate = 1200
         srlSenser.DataBits = 8
-        srlSenser.DiscardNull = False
         srlSenser.DtrEnable = False
         srlSenser.Handshake = Handshake.None
         srlSenser.Parity = Parity.None
-        srlSenser.ParityReplace = 63
         srlSenser.PortName = "COM5"
         srlSenser.ReadBufferSize = 140000
         srlSenser.ReadTimeout = -1
-        srlSenser.ReceivedBytesThreshold = 1
         srlSenser.RtsEnable = False
         srlSenser.StopBits = StopBits.One
         srlSenser.WriteBufferSize = 10000

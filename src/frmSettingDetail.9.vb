@@ -853,4 +853,58 @@ Partial Public Class frmSettingDetail
         btnDgainW.Enabled = True
     End Sub
 
+    Function fncDgainW(ByVal dat As String) As String
+        'D-Gain書込み
+        W_D_GAIN = dat
+        Return fncDvalueW(HEX_D_GAIN_W, HEX_D_GAIN_R, dat)
+    End Function
+
+    Function fncDoffsetW(ByVal dat As String) As String
+        'D-Offset書込み (符号は fncDoffsetpW)
+        W_D_OFFSET = dat
+        Return fncDvalueW(HEX_D_OFFSET_W, HEX_D_OFFSET_R, dat)
+    End Function
+
+    ' Writes Abs(value) x 100000 as six hex digits over the three data bytes, the encoding that
+    ' fncDgainR and fncDoffsetR decode, and compares the read-back.
+    Private Function fncDvalueW(ByVal cmdW As String, ByVal cmdR As String, ByVal dat As String) As String
+        Dim cHex As String
+        Dim reqRet As String
+        cHex = Hex(CLng(Math.Abs(CDbl(dat)) * 100000)).PadLeft(6, "0"c)
+        reqRet = fncCmdSend(HEX_STX, cmdW, cHex.Substring(0, 2), cHex.Substring(2, 2), cHex.Substring(4, 2), REC_DATA_BYTE)
+        If reqRet <> "OK" Then Return reqRet
+
+        reqRet = fncCmdSend(HEX_STX, cmdR, "00", "00", "00", REC_DATA_BYTE)
+        If reqRet <> "OK" Then Return reqRet
+
+        If Mid(REC_232C_DATA, 1, 6) = cHex Then
+            Return "OK"
+        Else
+            Return "COMP_ERR"
+        End If
+    End Function
+
+    Function fncDoffsetpW(ByVal dat As String) As String
+        'D-Offset符号書込み　"00":+ "01":-
+        Dim cHex As String
+        Dim reqRet As String
+        W_D_OFFSET_P = dat
+        If CDbl(dat) < 0 Then
+            cHex = "01"
+        Else
+            cHex = "00"
+        End If
+        reqRet = fncCmdSend(HEX_STX, HEX_D_OFFSET_P_W, cHex, "00", "00", REC_DATA_BYTE)
+        If reqRet <> "OK" Then Return reqRet
+
+        reqRet = fncCmdSend(HEX_STX, HEX_D_OFFSET_P_R, "00", "00", "00", REC_DATA_BYTE)
+        If reqRet <> "OK" Then Return reqRet
+
+        If Mid(REC_232C_DATA, 1, 2) = cHex Then
+            Return "OK"
+        Else
+            Return "COMP_ERR"
+        End If
+    End Function
+
 End Class

@@ -307,6 +307,7 @@ Partial Public Class frmSettingDetail
             If tmp <> "OK" Then
                 Return tmp
             End If
+            R_TITEN1_20 = R_TITEN1
 
         ElseIf CInt(R_FIRM_VER) > 11 Then
             tmp = fncTiten1_CT_20R()

@@ -721,11 +721,11 @@ Partial Public Class frmSettingDetail
             cHex0 = b.Substring(2, 2)
             cHex1 = b.Substring(0, 2)
         ElseIf Len(b) = 3 Then
-            cHex0 = b.Substring(2, 2)
+            cHex0 = b.Substring(1, 2)
             cHex1 = "0" & b.Substring(0, 1)
         ElseIf Len(b) = 2 Then
-            cHex0 = "00"
-            cHex1 = b.Substring(0, 2)
+            cHex0 = b.Substring(0, 2)
+            cHex1 = "00"
         ElseIf Len(b) = 1 Then
             cHex0 = "0" & b.Substring(0, 1)
             cHex1 = "00"
@@ -802,11 +802,11 @@ Partial Public Class frmSettingDetail
             cHex0 = b.Substring(2, 2)
             cHex1 = b.Substring(0, 2)
         ElseIf Len(b) = 3 Then
-            cHex0 = b.Substring(2, 2)
+            cHex0 = b.Substring(1, 2)
             cHex1 = "0" & b.Substring(0, 1)
         ElseIf Len(b) = 2 Then
-            cHex0 = "00"
-            cHex1 = b.Substring(0, 2)
+            cHex0 = b.Substring(0, 2)
+            cHex1 = "00"
         ElseIf Len(b) = 1 Then
             cHex0 = "0" & b.Substring(0, 1)
             cHex1 = "00"
@@ -906,5 +906,62 @@ Partial Public Class frmSettingDetail
             Return "COMP_ERR"
         End If
     End Function
+
+    Private Sub frmSettingDetail_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Me.Text = FORM_TITLE
+    End Sub
+
+    Private Sub btnDoffsetW_Click(sender As Object, e As EventArgs) Handles btnDoffsetW.Click
+
+        Dim chk As String
+        btnDoffsetW.Enabled = False
+
+        ' The sign and the magnitude are written from the same signed text, as 自動調整 does.
+        chk = fncWriteBeforeChk()
+        If chk = "OK" Then
+            chk = fncDoffsetpW(Trim(txtDoffsetW.Text))
+            If chk = "OK" Then chk = fncDoffsetW(Trim(txtDoffsetW.Text))
+            If chk = "OK" Then
+                R_D_OFFSET = Math.Abs(CDbl(W_D_OFFSET))
+                R_D_OFFSET_P = If(CDbl(W_D_OFFSET) < 0, "-1", "+1")
+            End If
+        End If
+
+        lblDoffsetOkNg.Text = chk
+        btnDoffsetW.Enabled = True
+    End Sub
+
+    Private Sub btnTiten1_20_CtW_Click(sender As Object, e As EventArgs) Handles btnTiten1_20_CtW.Click
+
+        Dim chk As String
+        Dim text As String
+        btnTiten1_20_CtW.Enabled = False
+
+        '地点情報1の文字数書込み、読込みで確認
+        chk = fncWriteBeforeChk()
+        If chk = "OK" Then
+            text = Hex(CInt(Trim(txtTiten1_20_CtW.Text))).PadLeft(2, "0"c)
+            chk = fncCmdSend(HEX_STX, HEX_TITEN1_20_CT_W, text, "00", "00", REC_DATA_BYTE)
+            If chk = "OK" Then chk = fncTiten1_Now_CT_20R()
+            If chk = "OK" Then
+                If CInt(R_TITEN1_CT_20) = CInt(Trim(txtTiten1_20_CtW.Text)) Then
+                    W_TITEN1_CT_20 = R_TITEN1_CT_20
+                Else
+                    chk = "COMP_ERR"
+                End If
+            End If
+        End If
+
+        lblTiten1_20_CtOkNg.Text = chk
+        btnTiten1_20_CtW.Enabled = True
+    End Sub
+
+    Private Sub btnHensuR_Click(sender As Object, e As EventArgs) Handles btnHensuR.Click
+        '変数読込
+        If fncReadBeforeChk() = "OK" AndAlso fncCmdSend(HEX_STX, HEX_VARIABLE_R, "00", "00", "00", REC_DATA_BYTE) = "OK" Then
+            R_VARIAVLE = REC_232C_DATA
+            lstLog.Items.Add("変数:" & R_VARIAVLE)
+        End If
+    End Sub
 
 End Class

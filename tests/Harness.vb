@@ -122,8 +122,16 @@ Public Module Harness
         End Get
     End Property
 
-    ' setting.ini pointing the program at the cradle link (manual search, /dev/ttyUSB0).
-    Public Sub WriteSettings(Optional port As String = "/dev/ttyUSB0", Optional dir As String = "/tmp")
+    ' The program's end of the cradle link; CRADLE_PORT lets runs side by side use their own.
+    Public ReadOnly Property CradlePort As String
+        Get
+            Return If(Environment.GetEnvironmentVariable("CRADLE_PORT"), "/dev/ttyUSB0")
+        End Get
+    End Property
+
+    ' setting.ini pointing the program at the cradle link (manual search).
+    Public Sub WriteSettings(Optional port As String = Nothing, Optional dir As String = "/tmp")
+        If port Is Nothing Then port = CradlePort
         File.WriteAllText(IniPath, "[Setting]" & vbLf & "HowPortSearch=1" & vbLf & "DeviceName=USB Serial Port" & vbLf &
                           "ComPort=" & port & vbLf & "DeltaAirRun=0" & vbLf & "Baurate=1200" & vbLf & "BaurateCheck=0" & vbLf &
                           "IniDirectory=" & dir & vbLf)

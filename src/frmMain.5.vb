@@ -141,6 +141,7 @@ Partial Public Class frmMain
                         MesureStartErr()
                         Exit Sub
                     End If
+                    FM_MS.cmbTiten1.Text = FM_SD.R_TITEN1
                 ElseIf CInt(FM_SD.R_FIRM_VER) > 11 Then
                     strRet = FM_SD.fncTiten1_Now_CT_20R()
                     If strRet <> "OK" Then

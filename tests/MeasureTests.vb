@@ -57,8 +57,9 @@ Public Module MeasureTests
         Check(Not ms.Visible AndAlso main.lblState.Text = "未接続" AndAlso main.mnuConnect.Text = "接続", "main window back to 未接続")
 
         Connect()
-        WaitFor(Function() main.lblSenserState.Text.StartsWith("予約中"), 30, "予約中")
-        Check(main.lblSenserState.Text.EndsWith(start.ToString("yyyy/MM/dd HH:mm")), "reserved for " & main.lblSenserState.Text)
+        ' 予約中 with the reserved date and time, or 測定中 from it once that time has passed.
+        Dim shown = If(main.lblSenserState.Text.StartsWith("予約中"), main.lblSenserState.Text.Substring(3), If(main.lblSenserState.Text = "測定中", main.lblStart.Text, main.lblSenserState.Text))
+        Check(shown.Replace(" ", "") = start.ToString("yyyy/MM/ddHH:mm"), "reserved for " & start & ", shows " & main.lblSenserState.Text & " " & main.lblStart.Text)
         Check(main.mnuMesureStart.Text = "測定停止" AndAlso main.mnuMesureStart.Enabled AndAlso Not main.mnuDataSave.Enabled, "menu offers 測定停止")
         Check(main.lblTiten1.Text = "WELL-7" AndAlso main.lblTiten2.Text = "水中" AndAlso main.lblInterval.Text = "1分" AndAlso main.lblEndType.Text = "指定データ数 3 データ",
               "logger holds the dialog's values: " & main.lblTiten1.Text & " " & main.lblTiten2.Text & " " & main.lblInterval.Text & " " & main.lblEndType.Text)

@@ -150,11 +150,12 @@ do_status() {
     if [ -L "$port" ]; then echo "$port -> $(readlink "$port")"; else echo "$port absent"; fi
 }
 
-# Points the program's setting.ini at the link (manual search); its other keys stay as they are.
+# Points the program's setting.ini at the link (manual search); its other keys stay as they are,
+# and a new file gets the program's own defaults for them.
 point_settings() {
     local ini=${CRADLE_INI:-/usr/share/EVNOTRO/EVNOTRO/1.0.0/setting.ini} kv
     mkdir -p "$(dirname "$ini")"
-    [ -f "$ini" ] || printf '[Setting]\n' > "$ini"
+    [ -f "$ini" ] || printf '[Setting]\nDeviceName=USB Serial Port\nDeltaAirRun=0\nBaurate=1200\nBaurateCheck=0\n' > "$ini"
     for kv in HowPortSearch=1 "ComPort=$port"; do
         if grep -q "^${kv%%=*}=" "$ini"; then sed -i "s|^${kv%%=*}=.*|$kv|" "$ini"; else sed -i "/^\[Setting\]/a $kv" "$ini"; fi
     done

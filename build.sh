@@ -5,6 +5,6 @@ cd "$(dirname "$0")"
 mkdir -p build
 gcc -shared -fPIC -O2 -o build/libkernel32.so stubs/kernel32.c
 gcc -shared -fPIC -O2 -o build/libptyshim.so stubs/ptyshim.c -ldl
-dotnet build -nologo -v q src/EVNOTRO.vbproj -o build
-dotnet build -nologo -v q stubs/logger/Logger.vbproj -o build
-dotnet build -nologo -v q tests/Tests.vbproj -o build
+dotnet build -nologo -v q -clp:ErrorsOnly src/EVNOTRO.vbproj -o build
+dotnet build -nologo -v q -clp:ErrorsOnly stubs/logger/Logger.vbproj -o build
+dotnet build -nologo -v q -clp:ErrorsOnly tests/Tests.vbproj -o build

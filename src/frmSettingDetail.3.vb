@@ -44,8 +44,8 @@ Partial Public Class frmSettingDetail
             Else
 
                 If CInt(frmMain.FM_SD.R_FIRM_VER) > 11 Then
-                    ' The 20-character path stores the text itself in W_TITEN1_20. The
-                    ' one-character path stores the hex code in W_TITEN1.
+                    ' The 20-character path stores the text itself in W_TITEN1_20, as the
+                    ' one-character path stores the letter in W_TITEN1.
                     If fncTiten1_20W(txtTiten1_20W.Text) = "OK" Then
                         lblTiten1OkNg.Text = "OK"
                         frmMain.DISP_TITEN1_20 = W_TITEN1_20
@@ -87,7 +87,7 @@ Partial Public Class frmSettingDetail
 
 
         If [in] = text Then
-            W_TITEN1 = [in]
+            W_TITEN1 = Chr(Data)
             Return "OK"
         Else
             Return "COMP_ERR"

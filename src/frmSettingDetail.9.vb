@@ -255,10 +255,10 @@ Partial Public Class frmSettingDetail
         Dim chk As String
 
         chk = fncReadBeforeChk()
-        ' On a failed pre-check only btnSenserSettingRead is re-enabled, and lblCSConnect keeps
-        ' its old text.
+        ' A failed pre-check (no port, or no answer from the sensor) shows NG as well.
         If chk <> "OK" Then
             btnSenserSettingRead.Enabled = True
+            lblCSConnect.Text = "NG"
             Return
         End If
 

@@ -36,7 +36,8 @@
 '   stops at 32000 (type 01); 0x0B stops it (type 00).
 ' - 0x09 / 0x0A take the pressure input's present count as the zero / span count.
 ' - 0x0D sets a bank's record count: records are dropped, or made up dated start + k * interval.
-' - 0xA6 clears the site-1 text before 0xA5 writes it character by character (positions 1-20).
+' - 0xA6 sets only the site-1 length (the detail screen writes it on its own too); 0xA5 writes the
+'   characters one by one (positions 1-20).
 ' - The baud-rate check (0xA9) and the host's resets to 1200 (after 0x0C, 0xAA, 0x17) are tracked
 '   only: a pty does not carry a rate, so nothing is refused because of it. 0xA8 (no caller) takes
 '   00/01/02 as 1200/2400/4800.
@@ -684,12 +685,7 @@ Module LoggerMain
             Case &H12 : ScaleL = d1 * 256 + d2 : r = Ack(cc)
             Case &H13 : ScaleH = d1 * 256 + d2 : r = Ack(cc)
             Case &H14 : Site1Letter = d1 : r = Ack(cc)
-            Case &HA6
-                For k As Integer = 0 To 19
-                    Site1Text(k) = &H20
-                Next
-                Site1Count = Math.Min(d1, 20)
-                r = Ack(cc)
+            Case &HA6 : Site1Count = Math.Min(d1, 20) : r = Ack(cc)
             Case &HA5
                 If d2 >= 1 AndAlso d2 <= 20 Then Site1Text(d2 - 1) = d1 Else note = "position out of 1-20, ignored"
                 r = Ack(cc)

@@ -85,10 +85,4 @@ Public Module ConnectTests
         Pump(1500)
         Check(main.lblNowPress.Text = "-", "polling stopped")
     End Sub
-
-    ' The stand-in's notes of the frames it received.
-    Private Function LoggerLog() As String
-        Dim dir = If(Environment.GetEnvironmentVariable("CRADLE_DIR"), "/tmp/cradle-" & Path.GetFileName(CradlePort))
-        Return File.ReadAllText(Path.Combine(dir, "logger.log"))
-    End Function
 End Module

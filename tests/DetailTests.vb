@@ -33,8 +33,7 @@ Public Module DetailTests
 
     ' How many frames with this command byte the stand-in has received since it started.
     Friend Function Frames(cmd As String) As Integer
-        Dim dir = If(Environment.GetEnvironmentVariable("CRADLE_DIR"), "/tmp/cradle-" & Path.GetFileName(CradlePort))
-        Return File.ReadAllLines(Path.Combine(dir, "logger.log")).Count(Function(l) l.Contains(" rx " & cmd & " "))
+        Return LoggerLog().Split(CChar(vbLf)).Count(Function(l) l.Contains(" rx " & cmd & " "))
     End Function
 
     Friend Function Near(text As String, value As Double, tolerance As Double) As Boolean

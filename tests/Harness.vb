@@ -142,6 +142,12 @@ Public Module Harness
         Shell("stubs/cradle.sh start " & String.Join(" ", options))
     End Sub
 
+    ' The stand-in's notes (the frames it received) from its cradle folder.
+    Public Function LoggerLog() As String
+        Dim dir = If(Environment.GetEnvironmentVariable("CRADLE_DIR"), "/tmp/cradle-" & Path.GetFileName(CradlePort))
+        Return File.ReadAllText(Path.Combine(dir, "logger.log"))
+    End Function
+
     Public Sub StopLogger()
         Shell("stubs/cradle.sh stop")
     End Sub

@@ -22,8 +22,7 @@ Public Module MeasureTests
 
     ' Command bytes the stand-in has received so far (from its notes in the cradle folder).
     Private Function LoggerCommands() As List(Of String)
-        Dim dir = If(Environment.GetEnvironmentVariable("CRADLE_DIR"), "/tmp/cradle-" & Path.GetFileName(CradlePort))
-        Return File.ReadAllLines(Path.Combine(dir, "logger.log")).Where(Function(l) l.Contains(" logger: rx ")).
+        Return LoggerLog().Split(CChar(vbLf)).Where(Function(l) l.Contains(" logger: rx ")).
             Select(Function(l) l.Substring(l.IndexOf(" rx ") + 4, 2)).ToList()
     End Function
 

@@ -186,7 +186,9 @@ Public Module DetailTests
         Pump(6000)
         Check(sd.lstLog.Items.Count = rows AndAlso sd.pnlWrite.Enabled, "sampling stopped")
 
+        ' A new file, so that the dialog does not ask to overwrite from inside the answering tick.
         Dim target = Path.Combine(Application.CommonAppDataPath, "list.csv")
+        File.Delete(target)
         FormHandler = Sub(f)
                           ' The save dialog: file name box and Save.
                           If f.Tag IsNot Nothing OrElse Not f.GetType().Name.Contains("DialogForm") Then Return

@@ -4,7 +4,6 @@
 #
 #   bash stubs/cradle.sh start [logger options...]   (re)start; returns once the port is ready
 #   bash stubs/cradle.sh stop                        stop both and remove the link
-#   bash stubs/cradle.sh status                      say what runs
 #
 # socat makes a pty pair: the program's end is linked at /dev/ttyUSB0 (SerialPort.GetPortNames
 # lists it), the other end is the stand-in's stdin/stdout (mono Logger.exe, stubs/logger). The link
@@ -138,18 +137,6 @@ do_start() {
     return 1
 }
 
-do_status() {
-    local name
-    for name in socat:socat logger:Logger holder:sleep; do
-        if running "${name%%:*}" "${name##*:}"; then
-            echo "${name%%:*} running (pid $(cat "$dir/${name%%:*}.pid"))"
-        else
-            echo "${name%%:*} not running"
-        fi
-    done
-    if [ -L "$port" ]; then echo "$port -> $(readlink "$port")"; else echo "$port absent"; fi
-}
-
 # Points the program's setting.ini at the link (manual search); its other keys stay as they are,
 # and a new file gets the program's own defaults for them.
 point_settings() {
@@ -166,6 +153,5 @@ cmd=${1:-}
 case "$cmd" in
     start) do_start "$@" && point_settings ;;
     stop) do_stop ;;
-    status) do_status ;;
-    *) echo "usage: bash $0 start [logger options...] | stop | status" >&2; exit 2 ;;
+    *) echo "usage: bash $0 start [logger options...] | stop" >&2; exit 2 ;;
 esac

@@ -2,7 +2,6 @@
 Public Module ConnectTests
     Public Sub TestConnectNewFirmwareReserved()
         StartLogger("--firmware", "13", "--state", "reserved", "--serial", "4321", "--pressure", "103.5", "--temperature", "18")
-        WriteSettings()
         Dim main = Connect()
         WaitFor(Function() main.lblSenserState.Text <> "-" AndAlso main.lblState.Text.StartsWith("データ受信中"), 60, "polling")
         Check(main.lblSenserState.Text.StartsWith("予約中  "), "state " & main.lblSenserState.Text)
@@ -19,7 +18,6 @@ Public Module ConnectTests
 
     Public Sub TestConnectOldFirmwareMeasuring()
         StartLogger("--firmware", "10", "--state", "measuring", "--records", "8000", "--interval", "3600", "--pressure", "99.2")
-        WriteSettings()
         Dim main = Connect()
         WaitFor(Function() main.lblSenserState.Text <> "-" AndAlso main.lblState.Text.StartsWith("データ受信中"), 60, "polling")
         Check(main.lblSenserState.Text = "測定中" AndAlso main.lblVer.Text = "10" AndAlso main.lblTiten1.Text = "A", "state, version, site 1")
@@ -37,7 +35,6 @@ Public Module ConnectTests
         CloseApp()
         Messages.Clear()
         StartLogger("--mute")
-        WriteSettings()
         main = StartMain()
         main.mnuConnect.PerformClick()
         WaitMessage("センサの　「抜き差し」　をして、再度接続ボタンを押して下さい", 60)
@@ -46,7 +43,6 @@ Public Module ConnectTests
 
     Public Sub TestLowBatteryAndOldClockWarnings()
         StartLogger("--low-battery", "--old-clock")
-        WriteSettings()
         Dim main = Connect()
         WaitFor(Function() main.lblCaution1.Visible, 30, "the caution shown")
         Check(main.lblCaution2.Visible AndAlso main.lblCaution3.Visible, "three caution labels")
@@ -59,7 +55,6 @@ Public Module ConnectTests
 
     Public Sub TestDisconnectNoThenYes()
         StartLogger()
-        WriteSettings()
         Dim main = Connect()
         Answer = YesTo("nothing")
         main.mnuConnect.PerformClick()
@@ -76,7 +71,6 @@ Public Module ConnectTests
 
     Public Sub TestFiveMinutesSendsSleep()
         StartLogger()
-        WriteSettings()
         Dim main = Connect()
         main.TIM_5MIN_FLAG = True
         WaitMessage("接続時間5分を超えました", 30)

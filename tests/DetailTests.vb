@@ -43,7 +43,6 @@ Public Module DetailTests
     Public Sub TestSettingsReadAndCradleCheck()
         Dim ctl = ControlFile("")
         StartLogger("--serial", "4321", "--records", "25", "--control", ctl)
-        WriteSettings()
         Dim sd = OpenFactory(StartMain())
         sd.btnSenserSettingRead.PerformClick()
         Check(sd.Text = "詳細設定画面", "title")
@@ -65,7 +64,6 @@ Public Module DetailTests
     ' screens close, the main window show the new values.
     Public Sub TestIdentitySendsShowOnReadAndMainScreens()
         StartLogger("--firmware", "11")
-        WriteSettings()
         Dim main = Connect()
         Dim sd = OpenFactory(main)
         sd.cmbTiten1W.Text = "K" : sd.btnTiten1W.PerformClick()
@@ -93,7 +91,6 @@ Public Module DetailTests
     Public Sub TestCalibrationSends()
         Dim ctl = ControlFile("pressure=72.4")
         StartLogger("--control", ctl)
-        WriteSettings()
         Dim sd = OpenFactory(StartMain())
         ' With L 69 / H 103 over 0.4 / 2.4 V, 72.4 kPa reads 0.6 V; after that zero, 99.6 kPa reads 2.22 V.
         sd.btnZeroW.PerformClick()
@@ -124,7 +121,6 @@ Public Module DetailTests
     ' Site 1 as text (firmware above 1.1) and its length, the forced count, the total count reset and the clock.
     Public Sub TestTextCountAndClockSends()
         StartLogger("--records", "10", "--old-clock")
-        WriteSettings()
         Dim sd = OpenFactory(StartMain())
         sd.txtTiten1_20W.Text = "TOKYO-BAY 7" : sd.btnTiten1W.PerformClick()
         sd.txtTiten1_20_CtW.Text = "5" : sd.btnTiten1_20_CtW.PerformClick()
@@ -144,7 +140,6 @@ Public Module DetailTests
     ' The acknowledged actions: soft reset, sleep, and DS ON resent every period until OFF.
     Public Sub TestActionSends()
         StartLogger()
-        WriteSettings()
         Dim sd = OpenFactory(StartMain())
         sd.btnSoftReset.PerformClick()
         sd.btnSleep.PerformClick()
@@ -163,7 +158,6 @@ Public Module DetailTests
 
     Public Sub TestSendsRefusedWhileMeasuring()
         StartLogger("--state", "measuring", "--records", "3")
-        WriteSettings()
         Dim sd = OpenFactory(StartMain())
         sd.txtSerW.Text = "999" : sd.btnSerW.PerformClick()
         sd.txtDgainW.Text = "2" : sd.btnDgainW.PerformClick()
@@ -173,7 +167,6 @@ Public Module DetailTests
 
     Public Sub TestLiveSamplingAndListSave()
         StartLogger()
-        WriteSettings()
         Dim sd = OpenFactory(StartMain())
         sd.btnNowSampleStart.PerformClick()
         Check(Not sd.pnlWrite.Enabled AndAlso sd.btnNowSampleStop.Enabled, "writes locked while sampling")

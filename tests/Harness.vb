@@ -137,9 +137,10 @@ Public Module Harness
                           "IniDirectory=" & dir & vbLf)
     End Sub
 
-    ' Starts the cradle link and the logger stand-in with the given options.
+    ' Starts the cradle link and the logger stand-in with the given options, and points setting.ini at it.
     Public Sub StartLogger(ParamArray options As String())
         Shell("stubs/cradle.sh start " & String.Join(" ", options))
+        WriteSettings()
     End Sub
 
     ' The stand-in's notes (the frames it received) from its cradle folder.

@@ -28,7 +28,6 @@ Public Module MeasureTests
 
     Public Sub TestStartReservesWithTheDialogValues()
         StartLogger("--firmware", "13")
-        WriteSettings()
         Dim main = Connect()
         Dim ms = OpenStartDialog(main)
         Check(ms.txtTiten1_20.Visible AndAlso Not ms.cmbTiten1.Visible AndAlso ms.dtpStart.Visible, "free-text site 1 and the start picker")
@@ -66,7 +65,6 @@ Public Module MeasureTests
 
     Public Sub TestStartOldFirmwareLetterSiteAtOnce()
         StartLogger("--firmware", "11")
-        WriteSettings()
         Dim main = Connect()
         Dim ms = OpenStartDialog(main)
         Check(ms.cmbTiten1.Visible AndAlso Not ms.txtTiten1_20.Visible AndAlso Not ms.dtpStart.Visible, "the A-Z list and no start picker")
@@ -94,7 +92,6 @@ Public Module MeasureTests
 
     Public Sub TestStartInputChecksWriteNothing()
         StartLogger("--firmware", "13")
-        WriteSettings()
         Dim main = Connect()
         Dim ms = OpenStartDialog(main)
         Dim sent = LoggerCommands().Count
@@ -125,7 +122,6 @@ Public Module MeasureTests
 
     Public Sub TestStartCancelResumesPolling()
         StartLogger("--firmware", "13")
-        WriteSettings()
         Dim main = Connect()
         Dim ms = OpenStartDialog(main)
         Check(main.lblSerial.Text = "-", "polling paused under the dialog")
@@ -139,7 +135,6 @@ Public Module MeasureTests
 
     Public Sub TestStopAsksThenStops()
         StartLogger("--firmware", "13", "--state", "measuring", "--records", "3")
-        WriteSettings()
         Dim main = Connect()
         WaitFor(Function() main.lblSenserState.Text = "測定中" AndAlso main.mnuMesureStart.Text = "測定停止" AndAlso main.mnuMesureStart.Enabled, 30, "測定中")
         Check(Not main.mnuDataSave.Enabled AndAlso Not main.mnuBeforeData.Enabled, "no data collection while measuring")

@@ -13,7 +13,6 @@ Public Module ProductCheckTests
     Public Sub TestWriteToSensor()
         Dim ctl = ControlFile("")
         StartLogger("--control", ctl)
-        WriteSettings()
         Dim main = StartMain()
         Dim pc = OpenProductCheck(main)
         pc.cmbWaterLevelW.SelectedIndex = 3 ' 10 m
@@ -36,7 +35,6 @@ Public Module ProductCheckTests
 
     Public Sub TestLiveReadingAndDigits()
         StartLogger()
-        WriteSettings()
         Dim pc = OpenProductCheck(StartMain())
         pc.tabProductCheck.SelectedTab = pc.t2
         pc.btnNowSampleStart.PerformClick()
@@ -56,7 +54,6 @@ Public Module ProductCheckTests
     Public Sub TestZeroAndSpanFromReading()
         Dim ctl = ControlFile("pressure=69")
         StartLogger("--control", ctl)
-        WriteSettings()
         Dim pc = OpenProductCheck(StartMain())
         pc.tabProductCheck.SelectedTab = pc.t2
         pc.btnNowSampleStart.PerformClick()
@@ -85,7 +82,6 @@ Public Module ProductCheckTests
     Public Sub TestAutoAdjust()
         Dim ctl = ControlFile("")
         StartLogger("--control", ctl)
-        WriteSettings()
         Dim main = StartMain()
         Dim pc = OpenProductCheck(main)
         Answer = Function(t)
@@ -105,7 +101,6 @@ Public Module ProductCheckTests
 
     Public Sub TestSensorInfoRead()
         StartLogger("--serial", "42", "--records", "7")
-        WriteSettings()
         Dim pc = OpenProductCheck(StartMain())
         pc.tabProductCheck.SelectedTab = pc.t3
         pc.btnSenserInfoR.PerformClick()
@@ -121,7 +116,6 @@ Public Module ProductCheckTests
     ' Sleep, and TOTAL CT リセット only after Yes.
     Public Sub TestSleepAndTotalCountReset()
         StartLogger()
-        WriteSettings()
         Dim pc = OpenProductCheck(StartMain())
         pc.btnSleep.PerformClick()
         Check(pc.lblSoftSleepOkNg.Text = "OK" AndAlso Frames("17") = 1, "sleep sent")
@@ -135,7 +129,6 @@ Public Module ProductCheckTests
 
     Public Sub TestDsOnResentUntilOff()
         StartLogger()
-        WriteSettings()
         Dim pc = OpenProductCheck(StartMain())
         ' The period is 30 s; a shorter one keeps the test short.
         pc.timDsOn.Interval = 1500
@@ -152,7 +145,6 @@ Public Module ProductCheckTests
     Public Sub TestReconnect()
         Dim ctl = ControlFile("")
         StartLogger("--control", ctl)
-        WriteSettings()
         Dim pc = OpenProductCheck(Connect())
         pc.btnReconnect.PerformClick()
         Check(pc.txtReconnect.Text = "OK" AndAlso Frames("A9") >= 1, "reconnect OK")

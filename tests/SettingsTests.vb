@@ -2,7 +2,6 @@
 Public Module SettingsTests
     Public Sub TestAdjustClockToPc()
         StartLogger("--state", "stopped")
-        WriteSettings()
         Dim main = Connect()
         ' The logger's clock is put off first, through the program's own clock writer.
         main.timDataRead.Enabled = False
@@ -25,7 +24,6 @@ Public Module SettingsTests
 
     Public Sub TestPortSettingsOkWhileConnected()
         StartLogger()
-        WriteSettings()
         Dim main = Connect()
         main.mnuComSetting.PerformClick()
         Dim sc = main.FM_SC

@@ -7,7 +7,7 @@
 '   reply   R0 R1 R2 RC           RC = (0x100 - ((CC+R0+R1+R2) And &HFF)) And &HFF, CC = the command sent
 '   0x33    no reply frame: the bank's records follow at once, 5 bytes each, TH TL PH PL CK
 '           with CK = (0x100 - ((TH+TL+PH+PL) And &HFF)) And &HFF.
-' A frame with a bad checksum, a command the program does not define, and every frame while muted
+' A frame with a bad checksum, a command the program never sends, and every frame while muted
 ' get no answer.
 '
 ' Every read answers from the state below, which the writes change. The records and the live
@@ -39,10 +39,8 @@
 ' - 0xA6 sets only the site-1 length (the detail screen writes it on its own too); 0xA5 writes the
 '   characters one by one (positions 1-20).
 ' - The baud-rate check (0xA9) and the host's resets to 1200 (after 0x0C, 0xAA, 0x17) are tracked
-'   only: a pty does not carry a rate, so nothing is refused because of it. 0xA8 (no caller) takes
-'   00/01/02 as 1200/2400/4800.
-' - Commands the program defines but never sends: 06 preheat is read back by 26 and 3A, 10 auto
-'   disconnect time by 3D, 34 reads the pressure input like 31; 61 gets no answer (no meaning known).
+'   only: a pty does not carry a rate, so nothing is refused because of it.
+' - Commands the program defines but never sends (06, 10, 26, 34, 3A, 3D, 61, A8) get no answer.
 ' - Start values: interval 600 s, scale L 69 / H 103, water level 00, site 1 "A", site 2 01 (air),
 '   VREF 2.596 V, zero 0.40 V, span 2.40 V, gain 1, offset +0, battery 3.600 V, total count 150000
 '   (1440000 with --low-battery); the clock-set date is today (--old-clock: a year ago).
@@ -63,7 +61,7 @@
 '   --temperature C     simulated temperature [22.5]
 '   --interval S        measuring interval in seconds, also for the records made up at start [600]
 '   --control FILE      re-read when it changes; lines "pressure=105.2", "temperature=20",
-'                       "mute=1", "low-battery=1" override the options while they stand
+'                       "mute=1" override the options while they stand
 Option Strict On
 
 Imports System.Collections.Generic
@@ -118,8 +116,6 @@ Module LoggerMain
     Dim Site1Count As Integer
     Dim Site2 As Integer
     Dim WaterLevel As Integer
-    Dim Preheat As Integer
-    Dim AutoDisconnect As Integer
 
     ' Clock (the logger's clock is the PC's clock plus this offset)
     Dim ClockOffset As TimeSpan
@@ -284,8 +280,6 @@ Module LoggerMain
         Site1Letter = AscW("A"c)
         SetSite1Text("A")
         Site2 = &H1
-        Preheat = 1
-        AutoDisconnect = 5
 
         VrefMv = 2596
         ZeroCount = CInt(Math.Round(0.4 * 65535 / 2.596))
@@ -616,14 +610,12 @@ Module LoggerMain
                     If Double.TryParse(value, NumberStyles.Float, CultureInfo.InvariantCulture, d) Then BaseTemperature = d
                 Case "mute"
                     Muted = IsOn(value)
-                Case "low-battery"
-                    LowBattery = IsOn(value)
                 Case Else
                     Log("control: unknown key '" & key & "'")
             End Select
         Next
-        Log(String.Format(CultureInfo.InvariantCulture, "control: pressure {0} kPa, temperature {1} C, mute {2}, low battery {3}", _
-                          BasePressure, BaseTemperature, Muted, LowBattery))
+        Log(String.Format(CultureInfo.InvariantCulture, "control: pressure {0} kPa, temperature {1} C, mute {2}", _
+                          BasePressure, BaseTemperature, Muted))
     End Sub
 
     Function IsOn(ByVal v As String) As Boolean
@@ -660,7 +652,6 @@ Module LoggerMain
                 End If
                 r = Ack(cc)
             Case &H5 : Interval = d1 * 256 + d2 : r = Ack(cc)
-            Case &H6 : Preheat = d1 : r = Ack(cc)
             Case &H8 : ReserveHour = d1 : ReserveMinute = d2 : ReserveFlag = d3 : r = Ack(cc)
             Case &HA7 : ReserveYmd(0) = d1 : ReserveYmd(1) = d2 : ReserveYmd(2) = d3 : r = Ack(cc)
             Case &H9 : ZeroCount = LivePressRaw() : note = "zero count " & ZeroCount : r = Ack(cc)
@@ -681,7 +672,6 @@ Module LoggerMain
                 r = Ack(cc)
             Case &HE : TotalCount = 0 : r = Ack(cc)
             Case &HF : DsOn = True : r = Ack(cc)
-            Case &H10 : AutoDisconnect = d1 : r = Ack(cc)
             Case &H12 : ScaleL = d1 * 256 + d2 : r = Ack(cc)
             Case &H13 : ScaleH = d1 * 256 + d2 : r = Ack(cc)
             Case &H14 : Site1Letter = d1 : r = Ack(cc)
@@ -699,14 +689,6 @@ Module LoggerMain
             Case &HA2 : GainCode = (d1 << 16) Or (d2 << 8) Or d3 : r = Ack(cc)
             Case &HA3 : OffsetCode = (d1 << 16) Or (d2 << 8) Or d3 : r = Ack(cc)
             Case &HA4 : OffsetSign = d1 : r = Ack(cc)
-            Case &HA8
-                r = Ack(cc)
-                Select Case d1
-                    Case 0 : SetBaud(1200, "A8 00")
-                    Case 1 : SetBaud(2400, "A8 01")
-                    Case 2 : SetBaud(4800, "A8 02")
-                    Case Else : note = "rate code unknown, ignored"
-                End Select
             Case &HA9
                 r = Ack(cc)
                 BaudCheck(d1, d2)
@@ -724,7 +706,6 @@ Module LoggerMain
             Case &H23 : r = Reply(cc, Bcd(now.Year Mod 100), Bcd(now.Month), Bcd(now.Day))
             Case &H24 : r = Reply(cc, Bcd(now.Hour), Bcd(now.Minute), Bcd(now.Second))
             Case &H25 : r = Reply16(cc, BankOf(d1).Interval)
-            Case &H26, &H3A : r = Reply(cc, Preheat, 0, 0)
             Case &H28 : r = Reply(cc, ReserveHour, ReserveMinute, ReserveStateFlag())
             Case &H59 : r = Reply(cc, ReserveYmd(0), ReserveYmd(1), ReserveYmd(2))
             Case &H29 : r = Reply16(cc, ZeroCount)
@@ -735,7 +716,7 @@ Module LoggerMain
             Case &H2E : r = ReplyTime(cc, BankOf(d1).StopTime)
             Case &H2F : r = Reply16(cc, BankOf(d1).Temps.Count)
             Case &H30 : r = Reply16(cc, TempRaw(SimTemperature(now)))
-            Case &H31, &H34 : r = Reply16(cc, LivePressRaw())
+            Case &H31 : r = Reply16(cc, LivePressRaw())
             Case &H32 : r = Reply(cc, StartStopFlag(), 0, 0)
             Case &H33
                 Dim b As Bank = BankOf(d1)
@@ -747,7 +728,6 @@ Module LoggerMain
             Case &H38 : r = Reply(cc, CurBank, 0, 0)
             Case &H39 : r = Reply16(cc, Interval)
             Case &H3C : r = Reply(cc, (TotalCount >> 16) And &HFF, (TotalCount >> 8) And &HFF, TotalCount And &HFF)
-            Case &H3D : r = Reply(cc, AutoDisconnect, 0, 0)
             Case &H3F : r = Reply(cc, 0, 0, 0)
             Case &H40 : r = Reply16(cc, BankOf(d1).ScaleL)
             Case &H41 : r = Reply16(cc, BankOf(d1).ScaleH)

@@ -436,6 +436,7 @@ Partial Public Class frmMain
                     STATE_TEXT = "データ受信中"
 
                     timDataRead.Enabled = True
+                    TIM_DATA_READ_FLAG = True
 
                     Me.Enabled = True
                 Else

@@ -314,7 +314,7 @@ Partial Class frmProductCheck
         Me.lblNowPressV.Font = New System.Drawing.Font("MS UI Gothic", 24.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.lblNowPressV.Location = New System.Drawing.Point(312, 6)
         Me.lblNowPressV.Name = "lblNowPressV"
-        Me.lblNowPressV.Size = New System.Drawing.Size(177, 33)
+        Me.lblNowPressV.Size = New System.Drawing.Size(177, 38)
         Me.lblNowPressV.TabIndex = 25
         Me.lblNowPressV.Text = "STOP"
         '

@@ -1,4 +1,4 @@
-' Issue 3: 接続 (two firmware kinds), the connect errors the code checks for, 切断, and the 5-minute battery saver.
+' Issue 3: 接続 (two firmware kinds), the connect errors the code checks for, 切断, and the 5-minute battery saver; issue 11: 自動 port search.
 Public Module ConnectTests
     Public Sub TestConnectNewFirmwareReserved()
         StartLogger("--firmware", "13", "--state", "reserved", "--serial", "4321", "--pressure", "103.5", "--temperature", "18")
@@ -39,6 +39,28 @@ Public Module ConnectTests
         main.mnuConnect.PerformClick()
         WaitMessage("センサの　「抜き差し」　をして、再度接続ボタンを押して下さい", 60)
         Check(main.lblState.Text = "未接続" AndAlso main.mnuConnect.Text = "接続" AndAlso main.Enabled, "not connected")
+    End Sub
+
+    ' Issue 11: 自動 port search, chosen in 設定 while not connected: a device name that no port carries, then the first start's name.
+    Public Sub TestAutoPortSearch()
+        StartLogger()
+        File.Delete(IniPath)
+        Dim main = StartMain()
+        Dim setDevice = Sub(name As String)
+                            main.mnuComSetting.PerformClick()
+                            WaitFor(Function() main.FM_SC.Visible, 60, "the settings screen")
+                            Check(main.FM_SC.rdbComSelAuto.Checked, "自動")
+                            main.FM_SC.txtDeviceName.Text = name
+                            main.FM_SC.btnOk.PerformClick()
+                        End Sub
+        setDevice("Bluetooth Port")
+        main.mnuConnect.PerformClick()
+        WaitFor(Function() main.lblState.Text = "クレイドルが未接続です", 30, "no such device")
+        Check(main.lblState.ForeColor = Drawing.Color.Red AndAlso Messages.Count = 1 AndAlso Messages(0).Contains("センサと接続出来ません"), "message: " & String.Join(" | ", Messages))
+        setDevice("USB Serial Port")
+        Check(File.ReadAllText(IniPath).Contains("HowPortSearch=0" & vbLf & "DeviceName=USB Serial Port" & vbLf & "ComPort=COM1"), "setting.ini")
+        Connect()
+        WaitFor(Function() main.lblState.Text.StartsWith("データ受信中") AndAlso IsNumeric(main.lblNowPress.Text), 30, "live readings")
     End Sub
 
     Public Sub TestLowBatteryAndOldClockWarnings()

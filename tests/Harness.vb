@@ -47,8 +47,14 @@ Public Module Harness
         Next
         StopLogger()
         Console.WriteLine(Passed & " passed, " & Failed & " failed")
+        ' Mono's shutdown now and then aborts in libgdiplus while it finalizes fonts ("free(): invalid
+        ' next size"); the result is known by now, so the process ends at once with it.
+        Console.Out.Flush()
+        ExitNow(If(Failed = 0, 0, 1))
         Return If(Failed = 0, 0, 1)
     End Function
+
+    Private Declare Sub ExitNow Lib "libc" Alias "_exit" (ByVal status As Integer)
 
     ' Ends the run when one test hangs in a modal loop that nothing answers.
     Private Sub WatchDog()

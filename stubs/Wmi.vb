@@ -5,9 +5,9 @@
 ' port this machine has, named "<kind> (<port>)" as Device Manager names ports.
 Friend Module Wmi
 
+    ' The program's one moniker is "winmgmts:\\.\root\cimv2".
     Public Function GetObject(ByVal PathName As String) As Object
-        If PathName.StartsWith("winmgmts:") Then Return New WmiService()
-        Return Interaction.GetObject(PathName)
+        Return New WmiService()
     End Function
 
     Friend Class WmiService

@@ -9,20 +9,19 @@ Partial Public Class frmMain
         Dim Chksum As String = ""
         Dim ret As String
 
-        ' Comparing a String with 16 converts the string to a number, so a non-numeric argument
-        ' throws here. The test uses the decimal value, so "12" becomes "012" while "16" and above
-        ' pass through unchanged.
-        If (dat1 < 16) Then
+        ' Comparing a String with 10 converts the string to a number, so a non-numeric argument
+        ' throws here. Values below 10 get a leading zero; "10" and above pass through unchanged.
+        If (dat1 < 10) Then
             dat1 = "0" & dat1
         Else
             Dim stemp As String = dat1
         End If
-        If (dat2 < 16) Then
+        If (dat2 < 10) Then
             dat2 = "0" & dat2
         Else
             Dim stemp As String = dat2
         End If
-        If (dat3 < 16) Then
+        If (dat3 < 10) Then
             dat3 = "0" & dat3
         Else
             Dim stemp As String = dat3

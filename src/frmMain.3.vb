@@ -193,9 +193,10 @@ Partial Public Class frmMain
                     DATE_YY = Now.Year - WDT.Year
                     DATE_YY = DATE_YY * 12
                 End If
-                ' Months and days are added only when the stored month is earlier than the current
-                ' month, so a clock set in the same month adds nothing for them.
-                If WDT.Month < Now.Month Then
+                ' The month difference is added whenever the months differ, so a clock set in
+                ' December of the year before adds 12 - 11 = 1. Days are added only when the stored
+                ' month is earlier than the current month; the same month adds nothing for them.
+                If WDT.Month <> Now.Month Then
                     DATE_MM = Now.Month - WDT.Month
                     DATE_MM = DATE_MM
                 End If

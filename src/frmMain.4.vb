@@ -663,26 +663,22 @@ L0:
 
     ''' <summary>
     ''' A caption click sets CLICK_FLAG so polling skips sensor calls while the window is held or
-    ''' dragged. For a caption drag, MyBase.WndProc does not return until the button is released. A
-    ''' minimized window clears the flag at once, so polling is not blocked.
+    ''' dragged. For a caption click or drag, MyBase.WndProc does not return until the button is
+    ''' released, so the flag is cleared when it returns.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As Message)
         Select Case m.Msg
             Case &HA1   ' WM_NCLBUTTONDOWN
                 CLICK_FLAG = True
                 MyBase.WndProc(m)
-                If Me.WindowState = FormWindowState.Minimized Then
-                    CLICK_FLAG = False ' クリックモード解除
-                End If
+                CLICK_FLAG = False ' クリックモード解除
             Case &HA0      ' WM_NCMOUSEMOVE
 
-                ' A non-client mouse move ends the click mode. The move is passed on only when it
-                ' clears the flag.
+                ' A non-client mouse move ends the click mode. The move is always passed on.
                 If CLICK_FLAG = True Then
                     CLICK_FLAG = False '解除。
-
-                    MyBase.WndProc(m)
                 End If
+                MyBase.WndProc(m)
                 If Me.WindowState = FormWindowState.Normal Then
                     Me.WindowState = FormWindowState.Normal
                 End If
@@ -812,7 +808,12 @@ L0:
         If (N_DLG_RESULT = DialogResult.OK) Then
             '.csvファイルに移し変え
 
-            System.IO.File.Copy(N_DeltaAirDataPath, objFdlg.FileName, True)
+            Try
+                System.IO.File.Copy(N_DeltaAirDataPath, objFdlg.FileName, True)
+            Catch ex As Exception
+                MessageBox.Show(objFdlg.FileName & "に書き出せませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
             MessageBox.Show("基準大気圧データをcsvファイルに書き出しました。")
         End If
 

@@ -16,15 +16,13 @@ Partial Public Class frmMain
         OFD.ShowHelp = False
 
         If OFD.ShowDialog() = DialogResult.OK Then
-            ' The chosen file overwrites the stored reference file before it is parsed, so the old
-            ' reference is replaced even if parsing then fails.
-            System.IO.File.Copy(OFD.FileName, Application.CommonAppDataPath & "\基準大気圧.csv", True)
-
             Dim aryFldBuf As New ArrayList
             Dim intLoop As Integer
             Dim strCsvFileName As String
 
-            strCsvFileName = Application.CommonAppDataPath & "\基準大気圧.csv"
+            ' The chosen file is parsed first and copied over the stored reference file only after
+            ' its header rows were read, so a file that cannot be read leaves the old reference.
+            strCsvFileName = OFD.FileName
             ' Code page 932 is Shift-JIS, matching the encoding the reference file is read with
             ' here.
             Dim objParser As New Microsoft.VisualBasic.FileIO.TextFieldParser(strCsvFileName, System.Text.Encoding.GetEncoding(932))
@@ -33,13 +31,24 @@ Partial Public Class frmMain
             objParser.HasFieldsEnclosedInQuotes = True
             objParser.TrimWhiteSpace = True
 
-            'csvファイルを１行ずつ処理(先頭行も含む)
-            For intLoop = 0 To 12
-                Dim strLine As String()
-                strLine = objParser.ReadFields
-                aryFldBuf.Add(strLine) '行を配列へ追加
-            Next
-            objParser.Close()
+            Try
+                'csvファイルを１行ずつ処理(先頭行も含む)
+                For intLoop = 0 To 12
+                    Dim strLine As String()
+                    strLine = objParser.ReadFields
+                    aryFldBuf.Add(strLine) '行を配列へ追加
+                Next
+            Catch ex As Exception
+                aryFldBuf.Add(Nothing)
+            Finally
+                objParser.Close()
+            End Try
+            ' A file that ends before row 12 or has a line that cannot be parsed is not taken.
+            If aryFldBuf(aryFldBuf.Count - 1) Is Nothing Then
+                MessageBox.Show(OFD.FileName & "は基準大気圧データとして読み込めません", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
+            System.IO.File.Copy(OFD.FileName, Application.CommonAppDataPath & "\基準大気圧.csv", True)
 
             mnuDeltaAirSerial.Text = "製番:" & aryFldBuf(1)(1)
 

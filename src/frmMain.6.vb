@@ -248,7 +248,12 @@ Partial Public Class frmMain
                 rtn = FM_SD.fncWriteBeforeChk               'タイデンの状態チェック
                 If rtn = "STOP_ERR" Then
                     MessageBox.Show("測定中、または予約中です。" & vbCr & "測定停止後に時間設定を行ってください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    TIM_CONNECT_FLAG = True
                     timDataRead.Enabled = True
+                    TIM_DATA_READ_FLAG = True
+                    tim5minutes.Enabled = True
+                    STATE_TEXT = "データ受信中"
+                    Me.Enabled = True
                     Exit Sub
                 End If
                 '

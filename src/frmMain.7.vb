@@ -18,8 +18,8 @@ Partial Public Class frmMain
         INT_RETRY_CT = INT_RETRY_CT + 1
 
         Call Me.subDispYokobouAll()
-        ' On the 20th tick the wait is abandoned: the data-read and five-minute timers and the
-        ' stopwatch are restarted and the user is told to try again. The counter is not reset
+        ' On the 20th tick the wait is abandoned: this timer stops, the data-read and five-minute
+        ' timers and the stopwatch are restarted and the user is told to try again. The counter is not reset
         ' here.
         If INT_RETRY_CT = 20 Then
             FM_MS_SC_SHOW_FLAG = False
@@ -32,6 +32,7 @@ Partial Public Class frmMain
             SW_MAIN.Start()
 
             timMesureStart.Enabled = False
+            timConnect.Enabled = False
             Me.Enabled = True
             MessageBox.Show("リトライエラー" & vbCr & "再度実行してください", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
@@ -138,14 +139,14 @@ Partial Public Class frmMain
                     ' up across the serial, state, calibration, version and interval reads rather
                     ' than per read.
                     Dim S_R_RETRY_CT As Integer = 0
-                    KEKKA = FM_SD.fncSerR()
                     For i = 1 To 5
+                        KEKKA = FM_SD.fncSerR()
                         If KEKKA = "OK" Then
                             BEFORE_SERIAL_NO = FM_SD.R_SERIAL_NO        '[一つ前のシリアル保持][診断データ読み込み]          2019/02/10
                             Exit For
                         Else
                             S_R_RETRY_CT = S_R_RETRY_CT + 1
-                            If S_R_RETRY_CT > 5 Then
+                            If S_R_RETRY_CT = 5 Then
                                 Call Me.subCennectErrProc()
                                 Exit Sub
                             End If
@@ -154,40 +155,43 @@ Partial Public Class frmMain
 
                     mnuSetting.Enabled = True
 
-                    KEKKA = FM_SD.fncStateAndReservTimeR()
-                    If KEKKA = "OK" Then
-                        ' "00" is the only state that allows data collection, clock adjustment and
-                        ' reading earlier data; "01" to "03" all offer stopping instead. Any other
-                        ' code leaves the menu text as it was.
-                        If FM_SD.R_STATE = "00" Then
-                            mnuMesureStart.Text = "測定開始"
-                            mnuDataSave.Enabled = True
-                            mnuAdjustRtc.Enabled = True
-                            mnuBeforeData.Enabled = True
-                            mnuDataSave.Text = "測定データ回収"                      '[発展タイプのエラー時のみ回収処理するための対応]2012/01/06 
-                        ElseIf FM_SD.R_STATE = "01" Then
-                            mnuMesureStart.Text = "測定停止"
-                            mnuDataSave.Enabled = False
-                            mnuAdjustRtc.Enabled = False
-                            mnuBeforeData.Enabled = False
-                        ElseIf FM_SD.R_STATE = "02" Then
-                            mnuMesureStart.Text = "測定停止"
-                            mnuDataSave.Enabled = False
-                            mnuAdjustRtc.Enabled = False
-                            mnuBeforeData.Enabled = False
-                        ElseIf FM_SD.R_STATE = "03" Then
-                            mnuMesureStart.Text = "測定停止"
-                            mnuDataSave.Enabled = False
-                            mnuAdjustRtc.Enabled = False
-                            mnuBeforeData.Enabled = False
+                    For i = 1 To 5
+                        KEKKA = FM_SD.fncStateAndReservTimeR()
+                        If KEKKA = "OK" Then
+                            ' "00" is the only state that allows data collection, clock adjustment and
+                            ' reading earlier data; "01" to "03" all offer stopping instead. Any other
+                            ' code leaves the menu text as it was.
+                            If FM_SD.R_STATE = "00" Then
+                                mnuMesureStart.Text = "測定開始"
+                                mnuDataSave.Enabled = True
+                                mnuAdjustRtc.Enabled = True
+                                mnuBeforeData.Enabled = True
+                                mnuDataSave.Text = "測定データ回収"                      '[発展タイプのエラー時のみ回収処理するための対応]2012/01/06 
+                            ElseIf FM_SD.R_STATE = "01" Then
+                                mnuMesureStart.Text = "測定停止"
+                                mnuDataSave.Enabled = False
+                                mnuAdjustRtc.Enabled = False
+                                mnuBeforeData.Enabled = False
+                            ElseIf FM_SD.R_STATE = "02" Then
+                                mnuMesureStart.Text = "測定停止"
+                                mnuDataSave.Enabled = False
+                                mnuAdjustRtc.Enabled = False
+                                mnuBeforeData.Enabled = False
+                            ElseIf FM_SD.R_STATE = "03" Then
+                                mnuMesureStart.Text = "測定停止"
+                                mnuDataSave.Enabled = False
+                                mnuAdjustRtc.Enabled = False
+                                mnuBeforeData.Enabled = False
+                            End If
+                            Exit For
+                        Else
+                            S_R_RETRY_CT = S_R_RETRY_CT + 1
+                            If S_R_RETRY_CT = 5 Then
+                                Call Me.subCennectErrProc()
+                                Exit Sub
+                            End If
                         End If
-                    Else
-                        S_R_RETRY_CT = S_R_RETRY_CT + 1
-                        If S_R_RETRY_CT = 5 Then
-                            Call Me.subCennectErrProc()
-                            Exit Sub
-                        End If
-                    End If
+                    Next
                     mnuMesureStart.Enabled = True
                     STATE_TEXT = "センサ情報 収集中"
                     lblState.ForeColor = Color.Black
@@ -490,9 +494,12 @@ MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
                         CONNECT_FLAG = False
                         mnuConnect.Text = "接続"
                         timDataRead.Enabled = False
+                        tim5minutes.Enabled = False
                         Me.Enabled = True
                         mnuMesureStart.Enabled = False
                         mnuDataSave.Enabled = False
+                        mnuAdjustRtc.Enabled = False
+                        mnuBeforeData.Enabled = False
                         mnuSetting.Enabled = True
 
                         ' The host port goes back to 1200 baud; the next connection detects the

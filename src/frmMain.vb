@@ -117,7 +117,7 @@ Partial Public Class frmMain
     Friend WithEvents Label19 As Label
 
     'OS slip function
-    Private Declare Function GetInputState Lib "USER32" () As Long
+    Private Declare Function GetInputState Lib "USER32" () As Integer
 
 
     '////////////////////

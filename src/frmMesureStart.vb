@@ -263,15 +263,17 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
     Protected Overrides Sub WndProc(ByRef m As Message)
         Const WM_NCLBUTTONDOWN As Integer = &HA1
-        Const WM_NCLBUTTONUP As Integer = &HA0
+        Const WM_NCLBUTTONUP As Integer = &HA2
 
         ' CLICK_END_FLAG is True while the left button is held on the title bar or border. During
-        ' that time timNowTime_Tick skips both device reads.
+        ' that time timNowTime_Tick skips both device reads. A caption click or drag returns from
+        ' MyBase.WndProc only on release, which then clears the flag too.
         Select Case m.Msg
             Case WM_NCLBUTTONDOWN
 
                 CLICK_END_FLAG = True
                 MyBase.WndProc(m)
+                CLICK_END_FLAG = False
 
 
             Case WM_NCLBUTTONUP
@@ -380,7 +382,6 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
         End If
 
         timBtnOk.Enabled = False
-        timNowTime.Enabled = False
 
         Dim FMcnt As Integer
 
@@ -420,10 +421,11 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
         If rdbEndData.Checked = True Then
 
-            ' IsNumeric also accepts decimals, and CInt rounds them, so "1.5" is checked as 2.
+            ' IsNumeric also accepts decimals and numbers beyond Integer; the range is checked on
+            ' the Double, and fncStopDataW rounds an accepted decimal with CInt.
             If IsNumeric(txtEndData.Text) = True Then
 
-                If CInt(txtEndData.Text) > 32000 Or CInt(txtEndData.Text) < 1 Then
+                If CDbl(txtEndData.Text) > 32000 Or CDbl(txtEndData.Text) < 1 Then
                     MessageBox.Show("指定データ数エラー" & vbCr & "指定データ数は1～32000データを入力してください", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                     btnOk.Enabled = True
@@ -441,6 +443,9 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
             End If
 
         End If
+
+        ' The clock display stops only once the input is accepted; a refused input keeps it going.
+        timNowTime.Enabled = False
 
         ' Each device step below is tried at most three times. When a failure finds FMcnt at 3,
         ' subBtnOkErr restores the form and shows the communication error, and the handler

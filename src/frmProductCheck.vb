@@ -121,6 +121,7 @@ Public Class frmProductCheck
             btnMicroCalAuto.Enabled = True
             btnAllW.Enabled = True
             btnSenserInfoR.Enabled = True
+            btnTotalReset.Enabled = True
             SAMPLE_FLAG = False
 
             lblNowPressV.Text = "STOP"
@@ -743,7 +744,7 @@ Public Class frmProductCheck
             End If
         Else
             btnSenserInfoR.Enabled = True
-            txtSenserInfo.Text = "測定中"
+            txtSenserInfo.Text = txtSenserInfo.Text & "◆測定停止日時：測定中" & vbCrLf
         End If
 
         s1 = frmMain.FM_SD.fncRtcSetDate
@@ -933,6 +934,8 @@ Public Class frmProductCheck
     End Sub
 
     Private Sub rdbDsOn_CheckedChanged(sender As Object, e As EventArgs) Handles rdbDsOn.CheckedChanged
+        ' Unchecking On (by Off, the timer or closing) raises this too; only checking it sends.
+        If rdbDsOn.Checked = False Then Exit Sub
 
         lblDsOnOkNg.Text = ""
 

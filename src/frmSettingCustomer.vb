@@ -93,16 +93,21 @@ Alias "WritePrivateProfileStringA" ( _
         txtDeviceName.Text = Trim(frmMain.FM_SD.DEVICE_NAME)
         cmbComNo.Text = Trim(frmMain.FM_SD.COM_PORT)
 
-        frmMain.FM_MS_SC_SHOW_FLAG = False
-        frmMain.timDataRead.Enabled = True
-        frmMain.mnuDataSave.Enabled = True
-        frmMain.mnuMesureStart.Enabled = True
+        ' As with Cancel, polling and the menus come back only while connected.
+        If frmMain.CONNECT_FLAG Then
+            frmMain.FM_MS_SC_SHOW_FLAG = False
+            frmMain.timDataRead.Enabled = True
+            frmMain.mnuDataSave.Enabled = True
+            frmMain.mnuMesureStart.Enabled = True
 
-        frmMain.TIM_CONNECT_FLAG = True
-        frmMain.TIM_DATA_READ_FLAG = True
-        frmMain.tim5minutes.Enabled = True
-        frmMain.mnuMesureStart.Enabled = True
-        frmMain.SW_MAIN.Start()
+            frmMain.TIM_CONNECT_FLAG = True
+            frmMain.TIM_DATA_READ_FLAG = True
+            frmMain.tim5minutes.Enabled = True
+            frmMain.mnuMesureStart.Enabled = True
+            frmMain.SW_MAIN.Start()
+        Else
+            frmMain.lblState.Text = "未接続"
+        End If
         ' The close is cancelled and the form is hidden, so the same instance can be shown again.
         e.Cancel = True
         Me.Hide()
@@ -264,23 +269,22 @@ Alias "WritePrivateProfileStringA" ( _
 
 
                 MessageBox.Show("通信設定を変更しました。" & vbCr & "再度、接続ボタンを押して下さい。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Else
+                ' Polling restarts only when the link was kept, not after the disconnect above.
+                frmMain.STATE_TEXT = "データ受信中"
+                frmMain.FM_MS_SC_SHOW_FLAG = False
+                frmMain.TIM_CONNECT_FLAG = True
+                frmMain.timDataRead.Enabled = True
+
+
+                frmMain.TIM_DATA_READ_FLAG = True
+                frmMain.tim5minutes.Enabled = True
+
+
+                frmMain.mnuMesureStart.Enabled = True
+
+                frmMain.SW_MAIN.Start()
             End If
-
-            ' This block runs whether or not the settings changed, so the timers restart after a
-            ' disconnect too.
-            frmMain.STATE_TEXT = "データ受信中"
-            frmMain.FM_MS_SC_SHOW_FLAG = False
-            frmMain.TIM_CONNECT_FLAG = True
-            frmMain.timDataRead.Enabled = True
-
-
-            frmMain.TIM_DATA_READ_FLAG = True
-            frmMain.tim5minutes.Enabled = True
-
-
-            frmMain.mnuMesureStart.Enabled = True
-
-            frmMain.SW_MAIN.Start()
         Else
             frmMain.lblState.Text = "未接続"
 

@@ -41,6 +41,7 @@ Partial Public Class frmSettingDetail
         ' Returns the number of characters copied, which is 0 when the key is missing.
         Ret = GetPrivateProfileString(Section, Key, [Default], Buf, length, Path)
         temp = Buf.Substring(0, InStr(Buf, Chr(0)) - 1)
+        Value = temp
 
         Return Ret
     End Function
@@ -147,8 +148,9 @@ Partial Public Class frmSettingDetail
 
                 ' The port name is taken from between the last "(" and the last ")". For example,
                 ' "... (COM3)" gives "COM3". If several devices match, their names are joined by
-                ' line breaks and the last parentheses in the whole text win.
-                If (Mid(port, 1, Len(device)) = device) Then
+                ' line breaks and the last parentheses in the whole text win. The key may stand
+                ' anywhere in the name, as FindComPortFromKey matches it.
+                If (InStr(port, device) > 0) Then
 
                     For i = Len(device) + 1 To Len(port)
                         If (Mid(port, i, 1) = "(") Then
@@ -161,7 +163,11 @@ Partial Public Class frmSettingDetail
                     check_com_port = Mid(port, start_mark, end_mark - start_mark + 1)
                     srlSenser.PortName = check_com_port
                     If (srlSenser.IsOpen = False) Then
-                        srlSenser.Open()
+                        Try
+                            srlSenser.Open()
+                        Catch ex As Exception
+                            Return False
+                        End Try
                     End If
                     Return True
 
@@ -181,7 +187,11 @@ Partial Public Class frmSettingDetail
                     If (com = myPortName) Then
                         srlSenser.PortName = com
                         If (srlSenser.IsOpen = False) Then
-                            srlSenser.Open()
+                            Try
+                                srlSenser.Open()
+                            Catch ex As Exception
+                                Return False
+                            End Try
                         End If
                         Return True
                     End If
@@ -534,6 +544,7 @@ Partial Public Class frmSettingDetail
 
         Dim ret As String
         ret = fncWriteBeforeChk()
+        If (ret = "OK") And IsNumeric(txtSerW.Text) = False Then ret = "INPUT_ERR"
         If (ret = "OK") Then
 
             ' The text is taken as a decimal number and converted to hex. For example, "300"
@@ -621,6 +632,9 @@ Partial Public Class frmSettingDetail
                 fncWriteBeforeChk = "STOP_ERR"
                 Exit Function
             End If
+        Else
+            fncWriteBeforeChk = ret
+            Exit Function
         End If
 
         fncWriteBeforeChk = "OK"

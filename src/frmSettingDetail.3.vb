@@ -35,7 +35,8 @@ Partial Public Class frmSettingDetail
             ' versions take the 20-character path.
             If R_FIRM_VER = "10" Or R_FIRM_VER = "11" Then
 
-                If fncTiten1W(cmbTiten1W.Text) = "OK" Then
+                Ret = fncTiten1W(cmbTiten1W.Text)
+                If Ret = "OK" Then
                     lblTiten1OkNg.Text = "OK"
                     frmMain.DISP_TITEN1 = W_TITEN1
                     R_TITEN1 = W_TITEN1
@@ -46,7 +47,8 @@ Partial Public Class frmSettingDetail
                 If CInt(frmMain.FM_SD.R_FIRM_VER) > 11 Then
                     ' The 20-character path stores the text itself in W_TITEN1_20, as the
                     ' one-character path stores the letter in W_TITEN1.
-                    If fncTiten1_20W(txtTiten1_20W.Text) = "OK" Then
+                    Ret = fncTiten1_20W(txtTiten1_20W.Text)
+                    If Ret = "OK" Then
                         lblTiten1OkNg.Text = "OK"
                         frmMain.DISP_TITEN1_20 = W_TITEN1_20
                         R_TITEN1_20 = W_TITEN1_20
@@ -115,7 +117,7 @@ Partial Public Class frmSettingDetail
 
         writechar = Trim(Hex(Data))
 
-        If Len(mojime) < 10 Then mojime = "0" + mojime
+        If Len(mojime) < 2 Then mojime = "0" + mojime
 
         Ret = fncCmdSend(HEX_STX, HEX_TITEN1_20_W, writechar, mojime, "00", REC_DATA_BYTE)
         If Ret <> "OK" Then Return Ret
@@ -134,8 +136,9 @@ Partial Public Class frmSettingDetail
         Dim mojime As String
 
 
-        ' The length limit and the count header use the trimmed text, but the loop below sends
-        ' every character of the untrimmed text.
+        ' The text is trimmed first, so the length limit, the count header and the characters sent
+        ' below all use the same text.
+        [in] = Trim([in])
         If Len(Trim([in])) > 20 Then Return "STR_OVER"
 
         '31M/Cヘッダー 分類(00)、入力データ文字数(nn),2Byte目以降は入力データ（可変)
@@ -186,11 +189,11 @@ Partial Public Class frmSettingDetail
 
         Ret = fncCmdSend(HEX_STX, HEX_MEMORY_R, "00", "00", "00", REC_DATA_BYTE)
 
-        ' This reads the second character of the send result. "0" maps to memory "01" and "1" maps
-        ' to "02". Any other value leaves the function returning Nothing.
-        If Ret.Substring(1, 1) = "0" Then
+        ' This reads the second character of the received data. "0" maps to memory "01" and "1"
+        ' maps to "02". Any other value leaves the function returning Nothing.
+        If REC_232C_DATA.Substring(1, 1) = "0" Then
             Return "01"
-        ElseIf Ret.Substring(1, 1) = "1" Then
+        ElseIf REC_232C_DATA.Substring(1, 1) = "1" Then
             Return "02"
         End If
 
@@ -665,6 +668,7 @@ Partial Public Class frmSettingDetail
         Dim High As String
         Dim Low As String
 
+        If IsNumeric(dat) = False Then Return "INPUT_ERR"
         ' W_SCALE_L takes the new value before the write is confirmed. The caller copies it only
         ' when OK is returned.
         W_SCALE_L = dat
@@ -795,6 +799,7 @@ Partial Public Class frmSettingDetail
         Dim text As String
         Dim SelectMemory As String
 
+        If IsNumeric(ct) = False Then Return "INPUT_ERR"
         ' The count is padded to four hex digits. 1000 gives "03E8", sent as "03","E8".
         Ret = Trim(Hex(ct))
 

@@ -230,7 +230,7 @@ Partial Public Class frmSettingDetail
                        R_RESERVE_TIME.Substring(0, 2) & ":" &
                        R_RESERVE_TIME.Substring(2, 2) & "開始"
                 End Select
-            ElseIf CInt(frmMain.FM_SD.R_FIRM_VER) > 11 Then
+            Else
                 lblStatesR.Text = DUM
                 btnSenserSettingRead.Enabled = True
                 Exit Sub

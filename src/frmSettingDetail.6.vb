@@ -206,6 +206,7 @@ Partial Public Class frmSettingDetail
         Catch ERR_DATA
             Return "FILE_OPEN_ERR"
         End Try
+        Return "OK"
 
     End Function
 

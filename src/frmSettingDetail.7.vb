@@ -303,7 +303,11 @@ Partial Public Class frmSettingDetail
             PrintLine(1, "番号. ,日付,時間,温度[℃],測定圧力[kPa(abs)],基準大気圧[kPa(abs)],水圧[mH2O](測定圧力－基準大気圧)×0.10197")
 
             DELTA_TIME_BY_SEC = R_INTERVAL
-            varIdxJ = 0
+            ' varIdxJ is the first data row: 16 with both 地点 lines written, one less for each one
+            ' left out above.
+            varIdxJ = 16
+            If Not (R_FIRM_VER = "10" Or R_FIRM_VER = "11" Or CInt(frmMain.FM_SD.R_FIRM_VER) > 11) Then varIdxJ = varIdxJ - 1
+            If Not (R_TITEN2 = "00" Or R_TITEN2 = "01") Then varIdxJ = varIdxJ - 1
 
             ' Closes the file with only the header written, and returns before the progress dialog
             ' is hidden.
@@ -323,11 +327,10 @@ Partial Public Class frmSettingDetail
                     STR_WORK1 = STR_DAY_WORK.Year & "/" & STR_DAY_WORK.Month & "/" & STR_DAY_WORK.Day
                     STR_WORK2 = STR_DAY_WORK.Hour & ":" & STR_DAY_WORK.Minute & ":" & STR_DAY_WORK.Second
 
-                    ' Row 16 is the first data row because 15 lines come before it: 13 header
-                    ' lines, the "," line and the column titles. If 地点1 or 地点2 is not written, or
-                    ' a header line is added, these formulas point at the wrong row. Example:
+                    ' With all 13 header lines, the "," line and the column titles before it, row
+                    ' 16 is the first data row; varIdxJ follows the lines actually written. Example:
                     ' 111.325 and 101.325 give 10 kPa, so the row shows 1.0197 mH2O.
-                    STR_ROW_DATA = Trim(Str(varIdxRow + 1)) & "," & STR_WORK1 & "," & STR_WORK2 & "," & TEMP_DATA(varIdxRow) & "," & KPA_DATA(varIdxRow) & "," & KIJUN_ATU_DATA(varIdxRow) & ",=(E" & varIdxRow + 16 & "-F" & varIdxRow + 16 & ")*0.10197"
+                    STR_ROW_DATA = Trim(Str(varIdxRow + 1)) & "," & STR_WORK1 & "," & STR_WORK2 & "," & TEMP_DATA(varIdxRow) & "," & KPA_DATA(varIdxRow) & "," & KIJUN_ATU_DATA(varIdxRow) & ",=(E" & varIdxRow + varIdxJ & "-F" & varIdxRow + varIdxJ & ")*0.10197"
 
                     PrintLine(1, STR_ROW_DATA)
 
@@ -415,7 +418,11 @@ Partial Public Class frmSettingDetail
             PrintLine(1, "番号. ,日付,時間,温度[℃],測定圧力[kPa(abs)],標準大気圧[kPa(abs)],水圧[mH2O](測定圧力－標準大気圧)×0.10197")
 
             DELTA_TIME_BY_SEC = R_INTERVAL
-            varIdxJ = 0
+            ' varIdxJ is the first data row: 16 with both 地点 lines written, one less for each one
+            ' left out above.
+            varIdxJ = 16
+            If Not (R_FIRM_VER = "10" Or R_FIRM_VER = "11" Or CInt(frmMain.FM_SD.R_FIRM_VER) > 11) Then varIdxJ = varIdxJ - 1
+            If Not (R_TITEN2 = "00" Or R_TITEN2 = "01") Then varIdxJ = varIdxJ - 1
 
             If datasu = 0 Then
 
@@ -432,7 +439,7 @@ Partial Public Class frmSettingDetail
                     STR_WORK1 = STR_DAY_WORK.Year & "/" & STR_DAY_WORK.Month & "/" & STR_DAY_WORK.Day
                     STR_WORK2 = STR_DAY_WORK.Hour & ":" & STR_DAY_WORK.Minute & ":" & STR_DAY_WORK.Second
 
-                    STR_ROW_DATA = Trim(Str(varIdxRow + 1)) & "," & STR_WORK1 & "," & STR_WORK2 & "," & TEMP_DATA(varIdxRow) & "," & KPA_DATA(varIdxRow) & "," & "101.325" & ",=(E" & varIdxRow + 16 & "-F" & varIdxRow + 16 & ")*0.10197"
+                    STR_ROW_DATA = Trim(Str(varIdxRow + 1)) & "," & STR_WORK1 & "," & STR_WORK2 & "," & TEMP_DATA(varIdxRow) & "," & KPA_DATA(varIdxRow) & "," & "101.325" & ",=(E" & varIdxRow + varIdxJ & "-F" & varIdxRow + varIdxJ & ")*0.10197"
 
                     PrintLine(1, STR_ROW_DATA)
 

@@ -332,7 +332,7 @@ Partial Public Class frmSettingDetail
     ''  返却値　
     ''  変更履歴　0
     ''
-    Public Function fncStopTypeNowR() As Boolean
+    Public Function fncStopTypeNowR() As String
 
         Dim data_str As String
         Dim res As String

@@ -321,8 +321,9 @@ Partial Public Class frmSettingDetail
         Dim cHex1 As String
         Dim reqRet As String
         ' Splits the value into high byte cHex0 and low byte cHex1, two hex digits each. Example:
-        ' 500 = 1F4 gives 01 and F4. Only one to four hex digits (0 to 65535) are handled. CInt
-        ' throws on empty or non-numeric text.
+        ' 500 = 1F4 gives 01 and F4. Only one to four hex digits (0 to 65535) are handled. Empty or
+        ' non-numeric text gives INPUT_ERR.
+        If IsNumeric(dat) = False Then Return "INPUT_ERR"
         str = Hex(CInt(dat))
         If Len(str) = 4 Then
             cHex0 = str.Substring(0, 2)
@@ -372,6 +373,7 @@ Partial Public Class frmSettingDetail
         pnlWrite.Enabled = True
         pnlSave.Enabled = True
         grpMesure.Enabled = True
+        rdbDsOff.Checked = True
         frmMain.FM_SDNV.Hide()
         If frmMain.FM_SDNV.rdbDsOn.Checked = True Then
             frmMain.FM_SDNV.rdbDsOn.Checked = False
@@ -650,6 +652,7 @@ Partial Public Class frmSettingDetail
 
     Private Sub rdbDsOn_CheckedChanged(sender As Object, e As EventArgs) Handles rdbDsOn.CheckedChanged
         Dim chk As String
+        If rdbDsOn.Checked = False Then Exit Sub
         lblDsOnOkNg.Text = fncWriteBeforeChk()
 
         chk = fncWriteBeforeChk()

@@ -41,7 +41,8 @@ Public Module ConnectTests
         Check(main.lblState.Text = "未接続" AndAlso main.mnuConnect.Text = "接続" AndAlso main.Enabled, "not connected")
     End Sub
 
-    ' Issue 11: 自動 port search, chosen in 設定 while not connected: a device name that no port carries, then the first start's name.
+    ' Issue 11: 自動 port search, chosen in 設定 while not connected: a device name that no port carries, the first
+    ' start's name in setting.ini, then a name that stands inside the port's name ("USB Serial Port (/dev/ttyUSB0)").
     Public Sub TestAutoPortSearch()
         StartLogger()
         File.Delete(IniPath)
@@ -59,6 +60,7 @@ Public Module ConnectTests
         Check(main.lblState.ForeColor = Drawing.Color.Red AndAlso Messages.Count = 1 AndAlso Messages(0).Contains("センサと接続出来ません"), "message: " & String.Join(" | ", Messages))
         setDevice("USB Serial Port")
         Check(File.ReadAllText(IniPath).Contains("HowPortSearch=0" & vbLf & "DeviceName=USB Serial Port" & vbLf & "ComPort=COM1"), "setting.ini")
+        setDevice("Serial Port")
         Connect()
         WaitFor(Function() main.lblState.Text.StartsWith("データ受信中") AndAlso IsNumeric(main.lblNowPress.Text), 30, "live readings")
     End Sub

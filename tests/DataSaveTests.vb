@@ -49,10 +49,13 @@ Public Module DataSaveTests
         Check(Header(lines, "製番") = "1234" AndAlso Header(lines, "地点1") = site AndAlso Header(lines, "測定データ数") = CStr(count), "header")
         Dim rows = lines.SkipWhile(Function(l) Not l.StartsWith("番号.")).Skip(1).ToArray()
         Check(rows.Length = count, rows.Length & " rows")
+        ' The water level formula points at its own row of the sheet.
+        Dim firstRow = Array.FindIndex(lines, Function(l) l.StartsWith("番号.")) + 2
         For i = 0 To count - 1
             Dim c = rows(i).Split(","c)
             Dim t = start.AddSeconds(i * interval)
             Check(c(0) = CStr(i + 1) AndAlso c(1) = t.Year & "/" & t.Month & "/" & t.Day AndAlso c(2) = t.Hour & ":" & t.Minute & ":" & t.Second, "row " & rows(i))
+            Check(c(6) = "=(E" & firstRow + i & "-F" & firstRow + i & ")*0.10197", "formula " & rows(i))
         Next
         Return rows
     End Function
@@ -97,6 +100,23 @@ Public Module DataSaveTests
         AnswerSaveDialog(True)
         SaveThrough(main, main.mnuBeforeData, "データを保存しました。")
         CheckCsv(dir, "A", 3, 60)
+    End Sub
+
+    ' A measurement with a site 2 code that the file has no line for: the formulas still point at their rows.
+    Public Sub TestSaveWithoutSite2Line()
+        StartLogger("--firmware", "13", "--interval", "60")
+        Dim dir = NewFolder("site2")
+        WriteSettings(dir:=dir)
+        Dim main = Connect()
+        main.timDataRead.Enabled = False
+        Check(main.FM_SD.fncTiten2W(2) = "OK" AndAlso main.FM_SD.fncMesStartW() = "OK" AndAlso main.FM_SD.fncMesStopW() = "OK", "site 2 code 02, one record")
+        main.timDataRead.Enabled = True
+        WaitFor(Function() main.mnuDataSave.Enabled AndAlso main.lblMemory.Text.Contains("(1/"), 60, "the new measurement")
+        AnswerSaveDialog(True)
+        SaveThrough(main, main.mnuDataSave, "データを保存しました。")
+        Dim lines = File.ReadAllLines(Directory.GetFiles(dir)(0))
+        Check(Not lines.Any(Function(l) l.StartsWith("地点2,")), "no 地点2 line")
+        CheckCsv(dir, "A", 1, 60)
     End Sub
 
     Public Sub TestSaveOldFirmwareNamesTheLetterSite()

@@ -110,6 +110,9 @@ Public Module DetailTests
         For Each l In {sd.lblVrefOkNg, sd.lblScaleLOkNg, sd.lblScaleHOkNg, sd.lblZeroNOkNg, sd.lblSpanNOkNg, sd.lblDgainOkNg, sd.lblDoffsetOkNg}
             Check(l.Text = "OK", l.Name & " shows " & l.Text)
         Next
+        sd.txtScaleLW.Text = "x" : sd.btnScaleLW.PerformClick()
+        sd.txtSerW.Text = "" : sd.btnSerW.PerformClick()
+        Check(sd.lblScaleLOkNg.Text = "INPUT_ERR" AndAlso sd.lblSerOkNg.Text = "INPUT_ERR" AndAlso sd.btnScaleLW.Enabled AndAlso sd.btnSerW.Enabled, "no numbers: " & sd.lblScaleLOkNg.Text & " " & sd.lblSerOkNg.Text)
         Check(Near(sd.txtZeroNW.Text, 0.005, 0.0001) AndAlso Near(sd.txtSpanNW.Text, 0.1, 0.0001), "typed zero / span read back: " & sd.txtZeroNW.Text & " " & sd.txtSpanNW.Text)
 
         sd.btnSenserSettingRead.PerformClick()
@@ -131,6 +134,10 @@ Public Module DetailTests
         For Each l In {sd.lblTiten1OkNg, sd.lblTiten1_20_CtOkNg, sd.lblKyouseiCtOkNg, sd.lblCtRstOkNg, sd.lblNowTimeOkNg}
             Check(l.Text = "OK", l.Name & " shows " & l.Text)
         Next
+        ' Refused text: 21 characters for site 1, a count that is no number.
+        sd.txtTiten1_20W.Text = "ABCDEFGHIJKLMNOPQRSTU" : sd.btnTiten1W.PerformClick()
+        sd.txtKyouseiCtW.Text = "x" : sd.btnKyouseiCtW.PerformClick()
+        Check(sd.lblTiten1OkNg.Text = "STR_OVER" AndAlso sd.lblKyouseiCtOkNg.Text = "INPUT_ERR" AndAlso sd.btnKyouseiCtW.Enabled, "refusals: " & sd.lblTiten1OkNg.Text & " " & sd.lblKyouseiCtOkNg.Text)
         sd.btnSenserSettingRead.PerformClick()
         Check(sd.lblTiten_20R.Text = "TOKYO", "site 1 cut to its new length: " & sd.lblTiten_20R.Text)
         Check(sd.lblMesCtR.Text = "300" AndAlso sd.lblTotalCtR.Text = "0", "counts: " & sd.lblMesCtR.Text & " " & sd.lblTotalCtR.Text)
@@ -154,6 +161,12 @@ Public Module DetailTests
         Dim sent = Frames("0F")
         Pump(4000)
         Check(Frames("0F") = sent, "no DS ON after OFF")
+        ' Closing the screen ends DS ON as well.
+        sd.rdbDsOn.Checked = True
+        sd.Close()
+        sent = Frames("0F")
+        Pump(4000)
+        Check(Frames("0F") = sent AndAlso Not sd.timDsOn.Enabled, "no DS ON after closing")
     End Sub
 
     Public Sub TestSendsRefusedWhileMeasuring()

@@ -105,7 +105,7 @@ Public Module MeasureTests
         ms.txtTiten1_20.Text = "AB"
         ms.txtEndData.Text = "x"
         Refused(ms, "指定データ数は数値を入力してください")
-        For Each count In {"0", "32001"}
+        For Each count In {"0", "32001", "99999999999"}
             ms.txtEndData.Text = count
             Refused(ms, "指定データ数は1～32000データを入力してください")
         Next

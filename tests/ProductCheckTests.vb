@@ -101,7 +101,8 @@ Public Module ProductCheckTests
 
     Public Sub TestSensorInfoRead()
         StartLogger("--serial", "42", "--records", "7")
-        Dim pc = OpenProductCheck(StartMain())
+        Dim main = StartMain()
+        Dim pc = OpenProductCheck(main)
         pc.tabProductCheck.SelectedTab = pc.t3
         pc.btnSenserInfoR.PerformClick()
         WaitMessage("OK", 30)
@@ -111,6 +112,14 @@ Public Module ProductCheckTests
         Next
         Dim saved = Path.Combine(Application.CommonAppDataPath, "SenserInfoData", "0042.txt")
         Check(File.Exists(saved) AndAlso File.ReadAllText(saved, Text.Encoding.GetEncoding("Shift-JIS")) = info, "saved as 0042.txt")
+
+        ' While measuring the stop date is not read; the rest of the info stays and is saved.
+        Check(main.FM_SD.fncMesStartW() = "OK", "measuring started")
+        Messages.Clear()
+        pc.btnSenserInfoR.PerformClick()
+        WaitMessage("OK", 30)
+        Check(pc.txtSenserInfo.Text.Contains("◆ｼﾘｱﾙ：42") AndAlso pc.txtSenserInfo.Text.Contains("◆測定停止日時：測定中") AndAlso pc.txtSenserInfo.Text.Contains("◆Dゲイン：1"), "info while measuring: " & pc.txtSenserInfo.Text)
+        Check(File.ReadAllText(saved, Text.Encoding.GetEncoding("Shift-JIS")) = pc.txtSenserInfo.Text, "saved again")
     End Sub
 
     ' Sleep, and TOTAL CT リセット only after Yes.

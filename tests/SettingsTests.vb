@@ -1,4 +1,5 @@
-' Issue 6: 設定 > センサの時計をPCの時計に合わせる, 設定 > 設定 (port settings: OK, CANCEL, close box) and the factory password.
+' Issue 6: 設定 > センサの時計をPCの時計に合わせる, 設定 > 設定 (port settings: OK, CANCEL, close box), the factory password, and
+' 設定 > 基準大気圧 from a file.
 Public Module SettingsTests
     Public Sub TestAdjustClockToPc()
         StartLogger("--state", "stopped")
@@ -20,6 +21,14 @@ Public Module SettingsTests
         Check(Math.Abs((Now - t).TotalMinutes) < 2, "clock " & main.lblTime.Text)
         Check(main.mnuRtcTime.Text = "センサ内蔵時計の時間：" & main.lblTime.Text, "menu line " & main.mnuRtcTime.Text)
         Check(Messages.Count = 2, "no error: " & String.Join(" | ", Messages))
+
+        ' Measuring by now, with the menu still offered: the refusal gives the main window and polling back.
+        main.timDataRead.Enabled = False
+        Check(main.FM_SD.fncMesStartW() = "OK", "measuring started")
+        Messages.Clear()
+        main.mnuAdjustRtc.PerformClick()
+        WaitMessage("測定中、または予約中です。", 60)
+        WaitFor(Function() main.Enabled AndAlso main.lblSenserState.Text.Contains("測定中"), 60, "polling after the refusal")
     End Sub
 
     Public Sub TestPortSettingsOkWhileConnected()
@@ -35,6 +44,7 @@ Public Module SettingsTests
         Check(Not sc.Visible, "screen closed")
         Check(File.ReadAllText(IniPath).Contains("DeviceName=Cradle B") AndAlso main.FM_SD.DEVICE_NAME = "Cradle B", "device name saved")
         WaitFor(Function() main.mnuConnect.Text = "接続" AndAlso main.lblState.Text = "未接続", 30, "disconnected")
+        Check(Not main.timDataRead.Enabled AndAlso Not main.mnuMesureStart.Enabled, "no polling on the closed port")
         ' Connecting again works with the saved settings.
         Connect()
     End Sub
@@ -56,6 +66,7 @@ Public Module SettingsTests
             Check(Not sc.Visible AndAlso Not sc.IsDisposed, "screen hidden")
             Check(sc.rdbComSelManu.Checked AndAlso sc.txtDeviceName.Text = "USB Serial Port" AndAlso sc.cmbComNo.Text = CradlePort, "controls put back")
             Check(File.ReadAllText(IniPath) = before, "setting.ini unchanged")
+            Check(Not main.timDataRead.Enabled AndAlso Not main.mnuMesureStart.Enabled, "no polling without a connection")
         Next
         ' OK writes the three keys and FM_SD, with nothing to disconnect.
         main.mnuComSetting.PerformClick()
@@ -95,5 +106,38 @@ Public Module SettingsTests
         Check(Messages.Count = 1 AndAlso Messages(0) = "パスワードが間違っています。", "wrong password: " & String.Join(" | ", Messages))
         Check(main.FM_SD.Visible AndAlso main.FM_SDNV.Visible, "the two factory screens open")
         Check(main.FM_SD.Text = "詳細設定画面" AndAlso main.FM_SDNV.Text = "出荷時　製造用", "titles")
+    End Sub
+
+    ' 設定 > 基準大気圧 > ファイルから読込: a reference file is taken into the menu and the stored copy; one with
+    ' fewer than 13 rows is refused and leaves both as they were.
+    Public Sub TestReferenceFromFile()
+        WriteSettings()
+        Dim main = StartMain()
+        Dim stored = Path.Combine(Application.CommonAppDataPath, "基準大気圧.csv")
+        Dim rows = {"型番,RALVONIA-00M（大気圧用）", "製番,555", "地点1,A", "地点2,大気", "大気圧補正,標準大気圧", "測定インターバル,10min", "圧力下限,69kPa(abs)",
+                    "圧力上限,103kPa(abs)", "水圧スケール,00mH2O", "測定開始日時,26/12/15 04:00:00", "測定停止日時,26/12/15 05:00:00", "測定データ数,7", "停止の種類,通常停止"}
+        Try
+            For Each take In {13, 5}
+                Dim source = Path.Combine(Path.GetTempPath(), "reference-" & take & ".csv")
+                File.WriteAllLines(source, rows.Take(take), Text.Encoding.GetEncoding(932))
+                FormHandler = Sub(f As Form)
+                                  If f.GetType().Name <> "DialogForm" OrElse f.Tag IsNot Nothing Then Return
+                                  f.Tag = "answered"
+                                  Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                                  Dim dlg = f.GetType().GetField("owner", flags).GetValue(f)
+                                  CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dlg), ComboBox).Text = source
+                                  CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dlg), Button).PerformClick()
+                              End Sub
+                main.mnuCopyDeltaAirFromFile.PerformClick()
+                WaitFor(Function() Messages.Count > 0, 30, "the result")
+                Check(File.ReadAllText(stored, Text.Encoding.GetEncoding(932)) = File.ReadAllText(Path.Combine(Path.GetTempPath(), "reference-13.csv"), Text.Encoding.GetEncoding(932)), "stored copy")
+                Check(main.mnuDeltaAirSerial.Text = "製番:555" AndAlso main.mnuDeltaAirStopKind.Text = "停止の種類:通常停止", "menu " & main.mnuDeltaAirSerial.Text)
+                Check(Messages.Single().EndsWith(If(take = 13, "を基準大気圧に設定しました", "は基準大気圧データとして読み込めません")), "message " & Messages.Single())
+                Messages.Clear()
+            Next
+        Finally
+            ' A stored reference changes what the start shows and how data is saved in later tests.
+            File.Delete(stored)
+        End Try
     End Sub
 End Module

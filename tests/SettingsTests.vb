@@ -1,5 +1,5 @@
 ' Issue 6: 設定 > センサの時計をPCの時計に合わせる, 設定 > 設定 (port settings: OK, CANCEL, close box), the factory password, and
-' 設定 > 基準大気圧 from a file.
+' 設定 > 基準大気圧補正 (reference file in and out).
 Public Module SettingsTests
     Public Sub TestAdjustClockToPc()
         StartLogger("--state", "stopped")
@@ -108,26 +108,30 @@ Public Module SettingsTests
         Check(main.FM_SD.Text = "詳細設定画面" AndAlso main.FM_SDNV.Text = "出荷時　製造用", "titles")
     End Sub
 
-    ' 設定 > 基準大気圧 > ファイルから読込: a reference file is taken into the menu and the stored copy; one with
-    ' fewer than 13 rows is refused and leaves both as they were.
+    ' 設定 > 基準大気圧補正 > ◆基準大気圧データ読込: a reference file is taken into the menu and the stored copy; one with
+    ' fewer than 13 rows is refused and leaves both as they were. ◆基準大気圧データ保存 copies the stored file out.
     Public Sub TestReferenceFromFile()
         WriteSettings()
         Dim main = StartMain()
         Dim stored = Path.Combine(Application.CommonAppDataPath, "基準大気圧.csv")
         Dim rows = {"型番,RALVONIA-00M（大気圧用）", "製番,555", "地点1,A", "地点2,大気", "大気圧補正,標準大気圧", "測定インターバル,10min", "圧力下限,69kPa(abs)",
                     "圧力上限,103kPa(abs)", "水圧スケール,00mH2O", "測定開始日時,26/12/15 04:00:00", "測定停止日時,26/12/15 05:00:00", "測定データ数,7", "停止の種類,通常停止"}
+        ' Answers the next open or save dialog with this file.
+        Dim chooseFile = Sub(name As String)
+                             FormHandler = Sub(f As Form)
+                                               If f.GetType().Name <> "DialogForm" OrElse f.Tag IsNot Nothing Then Return
+                                               f.Tag = "answered"
+                                               Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                                               Dim dlg = f.GetType().GetField("owner", flags).GetValue(f)
+                                               CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dlg), ComboBox).Text = name
+                                               CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dlg), Button).PerformClick()
+                                           End Sub
+                         End Sub
         Try
             For Each take In {13, 5}
                 Dim source = Path.Combine(Path.GetTempPath(), "reference-" & take & ".csv")
                 File.WriteAllLines(source, rows.Take(take), Text.Encoding.GetEncoding(932))
-                FormHandler = Sub(f As Form)
-                                  If f.GetType().Name <> "DialogForm" OrElse f.Tag IsNot Nothing Then Return
-                                  f.Tag = "answered"
-                                  Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                                  Dim dlg = f.GetType().GetField("owner", flags).GetValue(f)
-                                  CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dlg), ComboBox).Text = source
-                                  CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dlg), Button).PerformClick()
-                              End Sub
+                chooseFile(source)
                 main.mnuCopyDeltaAirFromFile.PerformClick()
                 WaitFor(Function() Messages.Count > 0, 30, "the result")
                 Check(File.ReadAllText(stored, Text.Encoding.GetEncoding(932)) = File.ReadAllText(Path.Combine(Path.GetTempPath(), "reference-13.csv"), Text.Encoding.GetEncoding(932)), "stored copy")
@@ -135,6 +139,18 @@ Public Module SettingsTests
                 Check(Messages.Single().EndsWith(If(take = 13, "を基準大気圧に設定しました", "は基準大気圧データとして読み込めません")), "message " & Messages.Single())
                 Messages.Clear()
             Next
+
+            ' ◆基準大気圧データ保存: the stored reference to a new file, then to a folder where no file can be made.
+            Dim copy = Path.Combine(Path.GetTempPath(), "reference-copy.csv")
+            File.Delete(copy)
+            For Each target In {copy, "/proc/reference-copy.csv"}
+                chooseFile(target)
+                main.mnuCopyDeltaAirToFile.PerformClick()
+                WaitFor(Function() Messages.Count > 0, 30, "the result")
+                Check(Messages.Single().Contains(If(target = copy, "基準大気圧データをcsvファイルに書き出しました。", "に書き出せませんでした。")), "message " & Messages.Single())
+                Messages.Clear()
+            Next
+            Check(File.ReadAllBytes(copy).SequenceEqual(File.ReadAllBytes(stored)), "copy")
         Finally
             ' A stored reference changes what the start shows and how data is saved in later tests.
             File.Delete(stored)

@@ -494,12 +494,9 @@ MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
                         CONNECT_FLAG = False
                         mnuConnect.Text = "接続"
                         timDataRead.Enabled = False
-                        tim5minutes.Enabled = False
                         Me.Enabled = True
                         mnuMesureStart.Enabled = False
                         mnuDataSave.Enabled = False
-                        mnuAdjustRtc.Enabled = False
-                        mnuBeforeData.Enabled = False
                         mnuSetting.Enabled = True
 
                         ' The host port goes back to 1200 baud; the next connection detects the

@@ -19,8 +19,8 @@ Partial Public Class frmMain
 
         Call Me.subDispYokobouAll()
         ' On the 20th tick the wait is abandoned: this timer stops, the data-read and five-minute
-        ' timers and the stopwatch are restarted and the user is told to try again. The counter is not reset
-        ' here.
+        ' timers and the stopwatch are restarted and the user is told to try again. The counter is
+        ' not reset here.
         If INT_RETRY_CT = 20 Then
             FM_MS_SC_SHOW_FLAG = False
             TIM_CONNECT_FLAG = True

@@ -39,11 +39,11 @@ Partial Public Class frmMain
                     aryFldBuf.Add(strLine) '行を配列へ追加
                 Next
             Catch ex As Exception
-                aryFldBuf.Add(Nothing)
+                aryFldBuf.Add(Nothing) '読めない行は欠けた行と同じ扱い
             Finally
                 objParser.Close()
             End Try
-            ' A file that ends before row 12 or has a line that cannot be parsed is not taken.
+            ' A file with fewer than 13 rows, or with a line that cannot be parsed, is not taken.
             If aryFldBuf(aryFldBuf.Count - 1) Is Nothing Then
                 MessageBox.Show(OFD.FileName & "は基準大気圧データとして読み込めません", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub

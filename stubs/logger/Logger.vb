@@ -12,7 +12,7 @@
 '
 ' Every read answers from the state below, which the writes change. The records and the live
 ' readings (0x30/0x31) come from a simulated temperature and pressure, turned into raw counts by the
-' inverse of the program's conversions (frmSettingDetail.8.vb fncTempConvert, fncKpaConvert):
+' inverse of the program's conversions (frmSettingDetail.MeasureData.vb fncTempConvert, fncKpaConvert):
 '   temperature  raw = signed 16 bit of round(C / 0.0625)
 '   pressure     kPa_pre = (kPa - offset * sign) / gain        (gain 1, offset 0 for firmware "10")
 '                raw = round(((kPa_pre - L) * (SPAN_V - ZERO_V) / (H - L) + ZERO_V) * 65535 / VREF)
@@ -21,7 +21,7 @@
 ' (t = the logger's clock), the bases from --temperature / --pressure or the control file.
 '
 ' Decisions where the program leaves a detail open:
-' - State: 32.R0 and 28.R2 follow the screens' labels (frmSettingDetail.5.vb, frmProductCheck.vb):
+' - State: 32.R0 and 28.R2 follow the screens' labels (frmSettingDetail.ReadAllAndStopMode.vb, frmProductCheck.vb):
 '   stopped 00/flag as written by 0x08, measuring started at once 00/01 (R_STATE 01),
 '   waiting for the reserved start 01/01 (R_STATE 02), measuring started by the reservation 01/00
 '   (R_STATE 03).
@@ -787,7 +787,7 @@ Module LoggerMain
         ClockSetDate = t.Date
     End Sub
 
-    ' The steps of fncBaudrateCheck (frmSettingDetail.2.vb): each probe is answered at the present
+    ' The steps of fncBaudrateCheck (frmSettingDetail.Serial.vb): each probe is answered at the present
     ' rate, then the rate moves where the program moves its port.
     Sub BaudCheck(ByVal d1 As Integer, ByVal d2 As Integer)
         If d1 = 0 Then

@@ -5,8 +5,6 @@ Option Strict Off
 Partial Public Class frmSettingDetail
     Inherits Form
 
-#Region "es"
-
 
     Private Sub btnTiten1W_Click(sender As Object, e As EventArgs) Handles btnTiten1W.Click
 
@@ -180,8 +178,6 @@ Partial Public Class frmSettingDetail
         Return "OK"
 
     End Function
-
-#End Region
 
     Public Function fncNowMemR() As String
 

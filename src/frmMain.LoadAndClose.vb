@@ -48,7 +48,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "メイン画面" & ChrW(12288) & "RALVONIA-PG-" & SOFT_VER
         mnuDeltaAir.Visible = False
         lblState.Text = "未接続"

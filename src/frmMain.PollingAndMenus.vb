@@ -525,7 +525,7 @@ L0:
     End Sub
 
 
-    Private Sub mnuDataRecovery_Click(sender As Object, e As EventArgs) Handles mnuDataSave.Click
+    Private Sub mnuDataSave_Click(sender As Object, e As EventArgs) Handles mnuDataSave.Click
         SW_MAIN.Stop()
         TIM_CONNECT_FLAG = False
         TIM_DATA_READ_FLAG = False
@@ -620,7 +620,7 @@ L0:
         timBeforeData.Enabled = True
 
     End Sub
-    Private Sub timNowTime_Tick(sender As Object, e As EventArgs) Handles timNowPcTime.Tick
+    Private Sub timNowPcTime_Tick(sender As Object, e As EventArgs) Handles timNowPcTime.Tick
         mnuPcTime.Text = "PC時計の時間　　　　 " & "：" & Now.ToString("yyyy/MM/dd  HH:mm")
     End Sub
 
@@ -689,7 +689,7 @@ L0:
         End Select
     End Sub
 
-    Private Sub mnuDeltaAir_Click_1(sender As Object, e As EventArgs) Handles mnuDeltaAir.Click
+    Private Sub mnuDeltaAir_Click(sender As Object, e As EventArgs) Handles mnuDeltaAir.Click
 
     End Sub
 
@@ -746,7 +746,7 @@ L0:
     ''' Copies the reference air-pressure CSV from CommonAppDataPath to a user-chosen file. If the
     ''' source is absent, nothing is written.
     ''' </summary>
-    Private Sub mnuCopyDeltaAir_Click(sender As Object, e As EventArgs) Handles mnuCopyDeltaAirToFile.Click
+    Private Sub mnuCopyDeltaAirToFile_Click(sender As Object, e As EventArgs) Handles mnuCopyDeltaAirToFile.Click
         Dim N_DeltaAirDataPath As String
         N_DeltaAirDataPath = Application.CommonAppDataPath & "\基準大気圧.csv"
         If System.IO.File.Exists(N_DeltaAirDataPath) = False Then

@@ -311,7 +311,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
     End Sub
 
 
-    Private Sub dtpStartymd_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpStart.GotFocus
+    Private Sub dtpStart_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpStart.GotFocus
 
         ' Touching the start picker selects the reserved start.
         rdbTime1Start.Checked = True
@@ -1067,7 +1067,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
     End Sub
 
-    Private Sub dtpEndymd_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpEnd.ValueChanged
+    Private Sub dtpEnd_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpEnd.ValueChanged
 
         ' Any value change, including one made from code, selects stopping at a date and time.
         rdbEndDateTime.Checked = True

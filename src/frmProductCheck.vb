@@ -105,7 +105,7 @@ Public Class frmProductCheck
     ''' The close is cancelled and the form is only hidden, so the same instance and its fields are
     ''' reused the next time it is shown. Sampling and DS mode are stopped first.
     ''' </summary>
-    Private Sub frmSettingDetailNowValue_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmProductCheck_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         If timNowSampling.Enabled = True Then                            'サンプリング中なら停止
 
@@ -143,7 +143,7 @@ Public Class frmProductCheck
 
     End Sub
 
-    Private Sub frmSettingDetailNowValue_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmProductCheck_Load(sender As Object, e As EventArgs) Handles Me.Load
 
     End Sub
 
@@ -274,7 +274,7 @@ Public Class frmProductCheck
     '電圧表示OK
 
 
-    Private Sub btnNowSampleStop_Click_1(sender As Object, e As EventArgs) Handles btnNowSampleStop.Click
+    Private Sub btnNowSampleStop_Click(sender As Object, e As EventArgs) Handles btnNowSampleStop.Click
 
         timNowSampling.Enabled = False
         btnNowSampleStop.Enabled = False

@@ -29,7 +29,7 @@ Partial Public Class frmMain
             ' a check.
             FM_MS.Dispose()
             FM_SC.Dispose()
-            FM_SDNV.Dispose()
+            FM_PC.Dispose()
             FM_SDIG.Dispose()
             FM_SD.Dispose()
         Else

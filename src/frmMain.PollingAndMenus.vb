@@ -6,7 +6,7 @@ Partial Public Class frmMain
     Public SOFT_VER As String = "11"
 
     Public FM_SD As New frmSettingDetail      'フォームインスタンスの作成
-    Public FM_SDNV As New frmProductCheck
+    Public FM_PC As New frmProductCheck
     Public FM_MS As New frmMesureStart
     Public FM_SC As New frmSettingCustomer
     Public FM_SDIG As New frmSaveDialog

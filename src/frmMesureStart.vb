@@ -25,21 +25,18 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
     '時刻格納変数
     Private NOW_RTC_TIME As DateTime
 
-    Private CLICK_END_FLAG As Boolean
-    Private TIM_NOW_TIME_END_FLAG As Boolean
+    Private CLICK_FLAG As Boolean
+    Private TIM_NOW_TIME_BUSY_FLAG As Boolean
 
     '関数定義
     Private Function IniWrite(ByVal Section As String, ByVal Key As String, ByVal Value As String) As Integer
         Dim IniFilename As String
-        Dim i As Integer
 
         ' The INI file sits next to the executable. WritePrivateProfileString returns nonzero on
         ' success.
         IniFilename = Application.StartupPath & "\" & "setting.ini"
 
-        i = WritePrivateProfileString(Section, Key, Value, IniFilename)
-
-        IniWrite = i
+        IniWrite = WritePrivateProfileString(Section, Key, Value, IniFilename)
     End Function
 
 
@@ -150,7 +147,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
         timBtnOk.Enabled = False
 
         'フォーム操作
-        CLICK_END_FLAG = False
+        CLICK_FLAG = False
 
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
@@ -205,36 +202,36 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
     Private Sub timNowTime_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timNowTime.Tick
 
-        Dim nowTime As String
+        Dim result As String
 
-        ' TIM_NOW_TIME_END_FLAG is True while this tick talks to the device, and the OK and Cancel
+        ' TIM_NOW_TIME_BUSY_FLAG is True while this tick talks to the device, and the OK and Cancel
         ' timers wait on it. The timer is stopped for the duration and restarted at the end.
-        TIM_NOW_TIME_END_FLAG = True
+        TIM_NOW_TIME_BUSY_FLAG = True
 
         timNowTime.Enabled = False
 
-        If CLICK_END_FLAG = False Then
-            nowTime = frmMain.FM_SD.fncNowTimeR()
+        If CLICK_FLAG = False Then
+            result = frmMain.FM_SD.fncNowTimeR()
 
             NOW_RTC_TIME = frmMain.FM_SD.R_NOW_TIME
-            If nowTime = "OK" Then
+            If result = "OK" Then
                 lblNowTime.Text = NOW_RTC_TIME.ToString("yyyy/MM/dd  HH:mm")
             Else
                 ' A failed clock read restarts the timer but still goes on to the version read.
-                TIM_NOW_TIME_END_FLAG = False
+                TIM_NOW_TIME_BUSY_FLAG = False
                 timNowTime.Enabled = True
                 lblNowTime.Text = "-"
 
             End If
 
         End If
-        If CLICK_END_FLAG = False Then
-            nowTime = frmMain.FM_SD.fncVerR()
+        If CLICK_FLAG = False Then
+            result = frmMain.FM_SD.fncVerR()
 
-            If nowTime = "OK" Then
+            If result = "OK" Then
 
             Else
-                TIM_NOW_TIME_END_FLAG = False
+                TIM_NOW_TIME_BUSY_FLAG = False
                 timNowTime.Enabled = True
                 Exit Sub
 
@@ -257,7 +254,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
         End If
 
         timNowTime.Enabled = True
-        TIM_NOW_TIME_END_FLAG = False
+        TIM_NOW_TIME_BUSY_FLAG = False
 
     End Sub
 
@@ -265,20 +262,20 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
         Const WM_NCLBUTTONDOWN As Integer = &HA1
         Const WM_NCLBUTTONUP As Integer = &HA2
 
-        ' CLICK_END_FLAG is True while the left button is held on the title bar or border. During
+        ' CLICK_FLAG is True while the left button is held on the title bar or border. During
         ' that time timNowTime_Tick skips both device reads. A caption click or drag returns from
         ' MyBase.WndProc only on release, which then clears the flag too.
         Select Case m.Msg
             Case WM_NCLBUTTONDOWN
 
-                CLICK_END_FLAG = True
+                CLICK_FLAG = True
                 MyBase.WndProc(m)
-                CLICK_END_FLAG = False
+                CLICK_FLAG = False
 
 
             Case WM_NCLBUTTONUP
 
-                CLICK_END_FLAG = False
+                CLICK_FLAG = False
                 MyBase.WndProc(m)
 
             Case Else
@@ -321,7 +318,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
     Private Sub timBtnCancel_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timBtnCancel.Tick
 
-        If TIM_NOW_TIME_END_FLAG = True Then
+        If TIM_NOW_TIME_BUSY_FLAG = True Then
             Exit Sub
 
         End If
@@ -368,7 +365,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
         Dim interval As String
 
-        Dim TimeSpan As TimeSpan
+        Dim span As TimeSpan
 
         Dim rtcNowTime As DateTime
         Dim staTime As DateTime
@@ -376,7 +373,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
         ' This handler runs every 500 ms until no clock tick is flagged as running. It then stops
         ' itself so the device writes happen only once.
-        If TIM_NOW_TIME_END_FLAG = True Then
+        If TIM_NOW_TIME_BUSY_FLAG = True Then
             Exit Sub
 
         End If
@@ -496,10 +493,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
             ' is 10:15:59, which is not earlier, so it is accepted.
             staTime = CDate(CStr(dtpStart.Value.Year) & "/" & CStr(dtpStart.Value.Month) & "/" & CStr(dtpStart.Value.Day) & " " & _
                                      dtpStart.Value.Hour.ToString & ":" & dtpStart.Value.Minute.ToString & ":59")
-            Dim ret As Integer
-            ret = DateTime.Compare(staTime, rtcNowTime)
-
-            If ret < 0 Then
+            If DateTime.Compare(staTime, rtcNowTime) < 0 Then
                 MessageBox.Show("測定開始年月日時間エラー" & vbCr & "測定開始年月日時間は「現在時刻以降の時間」に設定してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                 timNowTime.Enabled = True
@@ -523,10 +517,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 stopTime = CDate(CStr(dtpEnd.Value.Year) & "/" & CStr(dtpEnd.Value.Month) & "/" & CStr(dtpEnd.Value.Day) & " " & _
                              dtpEnd.Value.Hour.ToString & ":" & dtpEnd.Value.Minute.ToString & ":59")
-                Dim ret As Integer
-                ret = DateTime.Compare(stopTime, rtcNowTime)
-
-                If ret < 0 Then
+                If DateTime.Compare(stopTime, rtcNowTime) < 0 Then
                     MessageBox.Show("測定終了年月日時間エラー" & vbCr & "測定終了年月日時間は「現在時刻以降の時間」に設定してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                     timNowTime.Enabled = True
@@ -545,10 +536,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 stopTime = CDate(CStr(dtpEnd.Value.Year) & "/" & CStr(dtpEnd.Value.Month) & "/" & CStr(dtpEnd.Value.Day) & " " & _
                              dtpEnd.Value.Hour.ToString & ":" & dtpEnd.Value.Minute.ToString & ":00")
-                Dim ret As Integer
-                ret = DateTime.Compare(stopTime, staTime)
-
-                If ret < 0 Then
+                If DateTime.Compare(stopTime, staTime) < 0 Then
                     MessageBox.Show("測定終了年月日時間エラー" & vbCr & "測定終了年月日時間は「現在時刻以降の時間」に設定してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                     timNowTime.Enabled = True
@@ -645,15 +633,15 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
                 staTime = CDate(CStr(dtpStart.Value.Year) & "/" & CStr(dtpStart.Value.Month) & "/" & CStr(dtpStart.Value.Day) & " " & _
                                          dtpStart.Value.Hour.ToString & ":" & dtpStart.Value.Minute.ToString & ":00")
 
-                TimeSpan = staTime - rtcNowTime
+                span = staTime - rtcNowTime
 
 
                 ' A reserved start less than 90 s after the device clock is moved to clock + 90 s.
                 ' With the clock at 10:15:40 and a start of 10:16:00, the span is 20 s and 70 s
                 ' are added. The result, 10:17:10, is written as 10:17 with seconds "00".
-                If TimeSpan.TotalSeconds < 90 Then
+                If span.TotalSeconds < 90 Then
 
-                    staTime = staTime.AddSeconds(90 - TimeSpan.TotalSeconds)
+                    staTime = staTime.AddSeconds(90 - span.TotalSeconds)
                 Else
 
                 End If
@@ -789,23 +777,23 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
         ElseIf rdbEndDateTime.Checked = True Then
 
-            Dim TspEnd As DateTime
+            Dim endTime As DateTime
 
-            TspEnd = CDate(CStr(dtpEnd.Value.Year) & "/" & CStr(dtpEnd.Value.Month) & "/" & CStr(dtpEnd.Value.Day) & " " & _
+            endTime = CDate(CStr(dtpEnd.Value.Year) & "/" & CStr(dtpEnd.Value.Month) & "/" & CStr(dtpEnd.Value.Day) & " " & _
                                  dtpEnd.Value.Hour.ToString & ":" & dtpEnd.Value.Minute.ToString & ":00")
 
-            TimeSpan = TspEnd - staTime
+            span = endTime - staTime
 
             ' A stop less than 90 s after staTime is replaced by staTime itself, and the summary
             ' shows the replaced value.
-            If TimeSpan.TotalSeconds < 90 Then
+            If span.TotalSeconds < 90 Then
 
-                TspEnd = staTime
+                endTime = staTime
             Else
 
             End If
 
-            moji = moji & "測定終了条件=指定日時 " & TspEnd.ToString("yyyy/MM/dd  HH:mm") & vbCr & vbLf
+            moji = moji & "測定終了条件=指定日時 " & endTime.ToString("yyyy/MM/dd  HH:mm") & vbCr & vbLf
 
             For i = 1 To 3
 
@@ -827,7 +815,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
             For i = 1 To 3
 
-                result = frmMain.FM_SD.fncStopYMDW(TspEnd.Year, TspEnd.Month, TspEnd.Day)
+                result = frmMain.FM_SD.fncStopYMDW(endTime.Year, endTime.Month, endTime.Day)
 
                 If result = "OK" Then
                     Exit For
@@ -845,7 +833,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
             For i = 1 To 3
 
-                result = frmMain.FM_SD.fncStopHMW(TspEnd.Hour, TspEnd.Minute)
+                result = frmMain.FM_SD.fncStopHMW(endTime.Hour, endTime.Minute)
 
                 If result = "OK" Then
                     Exit For

@@ -62,25 +62,25 @@ Public Class frmProductCheck
 
     Private Sub timNowSampling_Tick(sender As Object, e As EventArgs) Handles timNowSampling.Tick
 
-        Dim s4 As String                                            '電圧設定用の桁数情報
+        Dim voltFormat As String                                            '電圧設定用の桁数情報
 
         ' NOW_PRESS_V_KETA is the number of decimals shown, 0 to 6. For example, 3 shows 0.40123
         ' as "0.401".
         Select Case NOW_PRESS_V_KETA
             Case 0
-                s4 = "0"
+                voltFormat = "0"
             Case 1
-                s4 = "0.0"
+                voltFormat = "0.0"
             Case 2
-                s4 = "0.00"
+                voltFormat = "0.00"
             Case 3
-                s4 = "0.000"
+                voltFormat = "0.000"
             Case 4
-                s4 = "0.0000"
+                voltFormat = "0.0000"
             Case 5
-                s4 = "0.00000"
+                voltFormat = "0.00000"
             Case 6
-                s4 = "0.000000"
+                voltFormat = "0.000000"
         End Select
 
         Dim s1 As String
@@ -91,7 +91,7 @@ Public Class frmProductCheck
             If SAMPLE_FLAG = True Then
                 ' The reading is taken on every tick but shown only while SAMPLE_FLAG is set, so
                 ' "STOP" stays after stopping.
-                lblNowPressV.Text = Format(CDbl(frmMain.FM_SD.R_NOW_PRESS_V), s4)
+                lblNowPressV.Text = Format(CDbl(frmMain.FM_SD.R_NOW_PRESS_V), voltFormat)
             End If
         Else
             If SAMPLE_FLAG = True Then
@@ -382,11 +382,9 @@ Public Class frmProductCheck
             ' Accepted window is 0.39 to 0.41 V. Outside it the operator must confirm, and No is
             ' the default button. On No, sampling resumes and nothing is written.
             If frmMain.FM_SD.R_NOW_PRESS_V > 0.41 Or frmMain.FM_SD.R_NOW_PRESS_V < 0.39 Then
-                Dim Myret1 As DialogResult
-                Myret1 = MessageBox.Show("0.4±0.01Vに入っていませんが書き込みますか？", "質問",
+                If MessageBox.Show("0.4±0.01Vに入っていませんが書き込みますか？", "質問",
                 MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation,
-                MessageBoxDefaultButton.Button2)
-                If Myret1 = DialogResult.No Then
+                MessageBoxDefaultButton.Button2) = DialogResult.No Then
                     btnZeroW.Enabled = True
                     timNowSampling.Enabled = True
                     Exit Sub
@@ -438,7 +436,7 @@ Public Class frmProductCheck
         btnSenserInfoR.Enabled = False
 
         Dim s1 As String
-        Dim s5 As String
+        Dim serialText As String
         Dim lng1 As Long
         Dim ds1 As IO.DirectoryInfo
 
@@ -826,17 +824,17 @@ Public Class frmProductCheck
         ' The serial is padded to 4 digits for the file name, so "12" gives "0012.txt". Longer
         ' serials are used as they are.
         If Len(frmMain.FM_SD.R_SERIAL_NO) = 1 Then
-            s5 = "000" & frmMain.FM_SD.R_SERIAL_NO
+            serialText = "000" & frmMain.FM_SD.R_SERIAL_NO
         ElseIf Len(frmMain.FM_SD.R_SERIAL_NO) = 2 Then
-            s5 = "00" & frmMain.FM_SD.R_SERIAL_NO
+            serialText = "00" & frmMain.FM_SD.R_SERIAL_NO
         ElseIf Len(frmMain.FM_SD.R_SERIAL_NO) = 3 Then
-            s5 = "0" & frmMain.FM_SD.R_SERIAL_NO
+            serialText = "0" & frmMain.FM_SD.R_SERIAL_NO
         Else
-            s5 = frmMain.FM_SD.R_SERIAL_NO
+            serialText = frmMain.FM_SD.R_SERIAL_NO
         End If
 
         ' The file is written in Shift-JIS, and a later read of the same serial overwrites it.
-        System.IO.File.WriteAllText(Application.CommonAppDataPath & "\SenserInfoData\" & s5 & ".txt",
+        System.IO.File.WriteAllText(Application.CommonAppDataPath & "\SenserInfoData\" & serialText & ".txt",
                  txtSenserInfo.Text, System.Text.Encoding.GetEncoding("Shift-JIS"))
 
         MessageBox.Show("OK")
@@ -868,11 +866,9 @@ Public Class frmProductCheck
             ' Accepted window is 2.39 to 2.41 V. Outside it the operator must confirm, and No is
             ' the default button.
             If frmMain.FM_SD.R_NOW_PRESS_V > 2.41 Or frmMain.FM_SD.R_NOW_PRESS_V < 2.39 Then
-                Dim Myret1 As DialogResult
-                Myret1 = MessageBox.Show("2.4±0.01Vに入っていませんが書き込みますか？", "質問",
+                If MessageBox.Show("2.4±0.01Vに入っていませんが書き込みますか？", "質問",
                 MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation,
-                MessageBoxDefaultButton.Button2)
-                If Myret1 = DialogResult.No Then
+                MessageBoxDefaultButton.Button2) = DialogResult.No Then
                     btnSpanW.Enabled = True
                     timNowSampling.Enabled = True
                     Exit Sub
@@ -1010,10 +1006,10 @@ Public Class frmProductCheck
     Private Sub btnMicroCalAuto_Click(sender As Object, e As EventArgs) Handles btnMicroCalAuto.Click
 
         Dim s1 As String
-        Dim sngPrH As Double
-        Dim sngPrL As Double
-        Dim sngGain As Double
-        Dim sngOffset As Double
+        Dim dblPrH As Double
+        Dim dblPrL As Double
+        Dim dblGain As Double
+        Dim dblOffset As Double
         Dim rtn As Integer
         Dim lngCt1 As Long
 
@@ -1074,7 +1070,7 @@ Public Class frmProductCheck
                 s1 = frmMain.FM_SD.fncNowPress
 
                 If s1 = "OK" Then
-                    sngPrL = frmMain.FM_SD.R_NOW_PRESS_KPA
+                    dblPrL = frmMain.FM_SD.R_NOW_PRESS_KPA
                 Else
                     MessageBox.Show("NG もう一度自動調整を押してください")
                     Exit Sub
@@ -1096,7 +1092,7 @@ MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.
                     s1 = frmMain.FM_SD.fncNowPress
 
                     If s1 = "OK" Then
-                        sngPrH = frmMain.FM_SD.R_NOW_PRESS_KPA
+                        dblPrH = frmMain.FM_SD.R_NOW_PRESS_KPA
                     Else
                         MessageBox.Show("NG もう一度自動調整を押してください")
                         Exit Sub
@@ -1118,34 +1114,34 @@ MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.
             Exit Sub
         End If
 
-        Dim sngScaleL As Double
-        Dim sngScaleH As Double
+        Dim dblScaleL As Double
+        Dim dblScaleH As Double
 
-        sngScaleL = CDbl(frmMain.FM_SD.R_SCALE_L)
-        sngScaleH = CDbl(frmMain.FM_SD.R_SCALE_H)
+        dblScaleL = CDbl(frmMain.FM_SD.R_SCALE_L)
+        dblScaleH = CDbl(frmMain.FM_SD.R_SCALE_H)
 
-        sngOffset = 0
-        sngGain = 1
+        dblOffset = 0
+        dblGain = 1
 
-        ' Fixed-point iteration for the straight line through (sngPrL, sngScaleL) and (sngPrH,
-        ' sngScaleH). It converges to gain = (ScaleH - ScaleL) / (PrH - PrL) and offset = ScaleL -
+        ' Fixed-point iteration for the straight line through (dblPrL, dblScaleL) and (dblPrH,
+        ' dblScaleH). It converges to gain = (ScaleH - ScaleL) / (PrH - PrL) and offset = ScaleL -
         ' PrL * gain, and it shrinks the error by PrL / PrH on each pass, so it settles only when
-        ' |sngPrL| < |sngPrH|. Example: L=69, H=103, PrL=70, PrH=105 gives gain 34/35 = 0.971429
+        ' |dblPrL| < |dblPrH|. Example: L=69, H=103, PrL=70, PrH=105 gives gain 34/35 = 0.971429
         ' and offset 1.0, because 70*0.971429+1 = 69 and 105*0.971429+1 = 103. With a factor of
         ' 0.667, 1000 passes is far more than enough.
         For lngCt1 = 1 To 1000
 
-            sngOffset = sngScaleL - sngPrL * sngGain
-            ' This is Double division, so sngPrH = 0 gives Infinity or NaN instead of an
+            dblOffset = dblScaleL - dblPrL * dblGain
+            ' This is Double division, so dblPrH = 0 gives Infinity or NaN instead of an
             ' exception, and that value is then written to the sensor.
-            sngGain = (sngScaleH - sngOffset) / sngPrH
+            dblGain = (dblScaleH - dblOffset) / dblPrH
 
         Next
 
 
         ' The gain is written and read back before either offset write. An NG after this point
         ' leaves the new gain paired with the old offset.
-        s1 = frmMain.FM_SD.fncDgainW(Trim(CStr(sngGain)))
+        s1 = frmMain.FM_SD.fncDgainW(Trim(CStr(dblGain)))
 
         If s1 = "OK" Then
         Else
@@ -1163,7 +1159,7 @@ MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.
 
         ' The same offset value goes to both the offset-P command and the offset command. The info
         ' read shows R_D_OFFSET * R_D_OFFSET_P as the D offset.
-        s1 = frmMain.FM_SD.fncDoffsetpW(Trim(CStr(sngOffset)))
+        s1 = frmMain.FM_SD.fncDoffsetpW(Trim(CStr(dblOffset)))
 
         If s1 = "OK" Then
         Else
@@ -1179,7 +1175,7 @@ MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.
             Exit Sub
         End If
 
-        s1 = frmMain.FM_SD.fncDoffsetW(Trim(CStr(sngOffset)))
+        s1 = frmMain.FM_SD.fncDoffsetW(Trim(CStr(dblOffset)))
 
         If s1 = "OK" Then
         Else
@@ -1198,8 +1194,8 @@ MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.
         MessageBox.Show("OK")
 
         ' Shown only after every write and read-back has succeeded.
-        Me.txtMicroCalOffset.Text = CStr(sngOffset)
-        Me.txtMicroCalGain.Text = CStr(sngGain)
+        Me.txtMicroCalOffset.Text = CStr(dblOffset)
+        Me.txtMicroCalGain.Text = CStr(dblGain)
 
 
     End Sub
@@ -1210,8 +1206,8 @@ MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.
 
     Private Sub btnReconnect_Click(sender As Object, e As EventArgs) Handles btnReconnect.Click
         Dim int As Integer
-        Dim c1 As Integer
-        Dim c2 As Integer
+        Dim okCount As Integer
+        Dim ngCount As Integer
         Dim s1 As String
 
         s1 = ""
@@ -1237,8 +1233,8 @@ MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.
             End If
         Next
 
-        c1 = 0
-        c2 = 0
+        okCount = 0
+        ngCount = 0
 
         ' At HI the link is accepted at once. Otherwise it needs 6 OK connect checks (they need
         ' not be consecutive) before 101 failures. Each attempt waits about 1 s (100 × 10 ms), so
@@ -1248,13 +1244,13 @@ MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.
                 s1 = frmMain.FM_SD.fncCSConnectCheck()
 
                 If s1 = "OK" Then
-                    c1 = c1 + 1
-                    If c1 > 5 Then
+                    okCount = okCount + 1
+                    If okCount > 5 Then
                         Exit Do
                     End If
                 Else
-                    c2 = c2 + 1
-                    If c2 > 100 Then
+                    ngCount = ngCount + 1
+                    If ngCount > 100 Then
                         Me.txtReconnect.Text = "NG"
                         MessageBox.Show(
                 "センサの　「抜き差し」　をして、再度接続ボタンを押して下さい", "警告",

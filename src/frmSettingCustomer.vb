@@ -46,15 +46,12 @@ Alias "WritePrivateProfileStringA" ( _
     '戻り値　WritePrivateProfileString： データの編集に成功した場合、ゼロ以外の値を返す。失敗した場合、0を返す。
 
     Private Function IniWrite(ByVal Section As String, ByVal Key As String, ByVal Value As String) As Integer
-        Dim ret As Integer
-
         ' The path depends on the application's company, product and version, so IniRead builds it
         ' the same way to find the same file.
         Dim Profile As String = Application.CommonAppDataPath + "\setting.ini"
 
         ' This is nonzero on success and zero on failure.
-        ret = WritePrivateProfileString(Section, Key, Value, Profile)
-        Return (ret)
+        Return WritePrivateProfileString(Section, Key, Value, Profile)
 
     End Function
 
@@ -153,7 +150,7 @@ Alias "WritePrivateProfileStringA" ( _
 
             frmMain.FM_SD.Show()
 
-            frmMain.FM_SDNV.Show()
+            frmMain.FM_PC.Show()
 
             ' The 5-minute timer stays stopped while the factory forms are open.
             frmMain.tim5minutes.Enabled = False
@@ -171,7 +168,7 @@ Alias "WritePrivateProfileStringA" ( _
         Dim keyset As Integer
         ' True means nothing changed. Any difference from the INI sets it False, and False
         ' triggers a disconnect below.
-        Dim CHANGE_SETTING_FLAG = True
+        Dim SETTING_UNCHANGED_FLAG = True
 
         Dim READstr As String
 
@@ -181,9 +178,9 @@ Alias "WritePrivateProfileStringA" ( _
         ' A missing or empty HowPortSearch value matches neither branch, so the search mode then
         ' counts as unchanged.
         If rdbComSelAuto.Checked And Trim(READstr) = "1" Then 'フラグ変化あり
-            CHANGE_SETTING_FLAG = False
+            SETTING_UNCHANGED_FLAG = False
         ElseIf rdbComSelManu.Checked And Trim(READstr) = "0" Then
-            CHANGE_SETTING_FLAG = False
+            SETTING_UNCHANGED_FLAG = False
         End If
 
         'フラグ変化なしの場合には再接続は行わない
@@ -193,14 +190,14 @@ Alias "WritePrivateProfileStringA" ( _
         ' counts as a change.
         If txtDeviceName.Text = Trim(READstr) Then
         Else
-            CHANGE_SETTING_FLAG = False
+            SETTING_UNCHANGED_FLAG = False
         End If
 
         'ComPort番号
         keyset = IniRead("Setting", "ComPort", READstr)
         If cmbComNo.Text = Trim(READstr) Then
         Else
-            CHANGE_SETTING_FLAG = False
+            SETTING_UNCHANGED_FLAG = False
         End If
 
         '自動(0)か手動(1)かをセットする
@@ -227,7 +224,7 @@ Alias "WritePrivateProfileStringA" ( _
 
             ' The disconnect runs only while connected and when at least one setting differs from
             ' the INI.
-            If Not CHANGE_SETTING_FLAG Then
+            If Not SETTING_UNCHANGED_FLAG Then
                 'フラグ変化ありの場合
                 'USB機器のコネクタを抜いた場合に検出できるようにする
                 READstr = frmMain.FM_SD.fncDisConnect()

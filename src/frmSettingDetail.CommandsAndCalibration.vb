@@ -374,20 +374,20 @@ Partial Public Class frmSettingDetail
         pnlSave.Enabled = True
         grpMesure.Enabled = True
         rdbDsOff.Checked = True
-        frmMain.FM_SDNV.Hide()
-        If frmMain.FM_SDNV.rdbDsOn.Checked = True Then
-            frmMain.FM_SDNV.rdbDsOn.Checked = False
+        frmMain.FM_PC.Hide()
+        If frmMain.FM_PC.rdbDsOn.Checked = True Then
+            frmMain.FM_PC.rdbDsOn.Checked = False
         End If
 
-        If frmMain.FM_SDNV.timNowSampling.Enabled = True Then
-            frmMain.FM_SDNV.timNowSampling.Enabled = False
-            frmMain.FM_SDNV.btnNowSampleStop.Enabled = False
-            frmMain.FM_SDNV.btnNowSampleStart.Enabled = True
+        If frmMain.FM_PC.timNowSampling.Enabled = True Then
+            frmMain.FM_PC.timNowSampling.Enabled = False
+            frmMain.FM_PC.btnNowSampleStop.Enabled = False
+            frmMain.FM_PC.btnNowSampleStart.Enabled = True
             Me.Enabled = True
         End If
         Me.Hide()
         ' Cancelling the close and hiding keeps this instance for reuse. The steps above stop
-        ' sampling here and in FM_SDNV and re-enable the panels, so the next show starts usable.
+        ' sampling here and in FM_PC and re-enable the panels, so the next show starts usable.
         e.Cancel = True
 
     End Sub

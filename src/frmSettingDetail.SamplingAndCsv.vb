@@ -121,7 +121,7 @@ Partial Public Class frmSettingDetail
         pnlWrite.Enabled = False
         pnlSave.Enabled = False
         grpMesure.Enabled = False
-        frmMain.FM_SDNV.Enabled = False
+        frmMain.FM_PC.Enabled = False
         btnListDataSave.Enabled = False
 
     End Sub
@@ -195,7 +195,7 @@ Partial Public Class frmSettingDetail
         pnlWrite.Enabled = True
         pnlSave.Enabled = True
         grpMesure.Enabled = True
-        frmMain.FM_SDNV.Enabled = True
+        frmMain.FM_PC.Enabled = True
         btnListDataSave.Enabled = True
     End Sub
 

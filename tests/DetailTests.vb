@@ -13,7 +13,7 @@ Public Module DetailTests
                           f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
                       End Sub
         main.FM_SC.mnuSettingFactory.PerformClick()
-        WaitFor(Function() main.FM_SD.Visible AndAlso main.FM_SDNV.Visible, 60, "the factory screens")
+        WaitFor(Function() main.FM_SD.Visible AndAlso main.FM_PC.Visible, 60, "the factory screens")
         FormHandler = Nothing
         Return main.FM_SD
     End Function

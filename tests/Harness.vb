@@ -191,7 +191,7 @@ Public Module Harness
             f.Dispose()
         Next
         If main IsNot Nothing Then
-            For Each f As Form In {main.FM_SD, main.FM_SDNV, main.FM_MS, main.FM_SC, main.FM_SDIG}
+            For Each f As Form In {main.FM_SD, main.FM_PC, main.FM_MS, main.FM_SC, main.FM_SDIG}
                 If f IsNot Nothing Then f.Dispose()
             Next
         End If

@@ -3,7 +3,7 @@ Public Module ProductCheckTests
 
     Private Function OpenProductCheck(main As frmMain) As frmProductCheck
         OpenFactory(main)
-        Return main.FM_SDNV
+        Return main.FM_PC
     End Function
 
     Private Function Decimals(text As String) As Integer

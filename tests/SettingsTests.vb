@@ -104,8 +104,8 @@ Public Module SettingsTests
             If pw = "" Then Check(Messages.Count = 0 AndAlso Not main.FM_SD.Visible, "empty password does nothing")
         Next
         Check(Messages.Count = 1 AndAlso Messages(0) = "パスワードが間違っています。", "wrong password: " & String.Join(" | ", Messages))
-        Check(main.FM_SD.Visible AndAlso main.FM_SDNV.Visible, "the two factory screens open")
-        Check(main.FM_SD.Text = "詳細設定画面" AndAlso main.FM_SDNV.Text = "出荷時　製造用", "titles")
+        Check(main.FM_SD.Visible AndAlso main.FM_PC.Visible, "the two factory screens open")
+        Check(main.FM_SD.Text = "詳細設定画面" AndAlso main.FM_PC.Text = "出荷時　製造用", "titles")
     End Sub
 
     ' 設定 > 基準大気圧補正 > ◆基準大気圧データ読込: a reference file is taken into the menu and the stored copy; one with

@@ -365,7 +365,7 @@ Partial Public Class frmMain
                         Next
 
                         Dim SOEJI As String
-                        Dim KEKKA_200 As String = ""
+                        Dim TITEN1_20_TEXT As String = ""
                         SOEJI = ""
 
                         ' Each point is requested by a two-digit index, so 7 is sent as "07" and
@@ -373,13 +373,13 @@ Partial Public Class frmMain
                         ' bound is taken once, when the loop starts.
                         For i = 1 To CLng(FM_SD.R_TITEN1_CT_20)
                             If i < 10 Then
-                                SOEJI = "0" & CStr(i)
+                                SOEJI = "0" & i
                             Else
                                 SOEJI = CStr(i)
                             End If
                             KEKKA = FM_SD.fncTiten1_Now_20R(SOEJI)
                             If KEKKA = "OK" Then
-                                KEKKA_200 = KEKKA_200 & FM_SD.R_TITEN1_20_1
+                                TITEN1_20_TEXT = TITEN1_20_TEXT & FM_SD.R_TITEN1_20_1
                             Else
                                 S_R_RETRY_CT = S_R_RETRY_CT + 1
                                 If S_R_RETRY_CT = 5 Then
@@ -396,8 +396,8 @@ Partial Public Class frmMain
 
                         ' The points are joined with no separator, in index order, and the same
                         ' text goes to both the sensor form and the display field.
-                        FM_SD.R_TITEN1_20 = KEKKA_200
-                        DISP_TITEN1_20 = KEKKA_200
+                        FM_SD.R_TITEN1_20 = TITEN1_20_TEXT
+                        DISP_TITEN1_20 = TITEN1_20_TEXT
 
                     End If
 
@@ -465,12 +465,10 @@ Partial Public Class frmMain
                 ' When already connected, the same tick works as the disconnect command. No is the
                 ' default button, so pressing Enter keeps the link.
                 If CONNECT_FLAG = True Then
-                    Dim ANSR As DialogResult
                     timSaveTimeState.Enabled = False
-                    ANSR = MessageBox.Show("切断しますか？",
+                    If MessageBox.Show("切断しますか？",
 "確認", MessageBoxButtons.YesNo,
-MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
-                    If ANSR = DialogResult.Yes Then
+MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                         KEKKA = FM_SD.fncDisConnect()
                         lblState.Text = "未接続"
                         timSaveTimeState.Enabled = False

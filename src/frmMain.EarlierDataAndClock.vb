@@ -136,7 +136,7 @@ Partial Public Class frmMain
                     Else
                         ' This shows the attempt number, so after three failures the message ends
                         ' with "リトライ回数=3".
-                        sMsg = "データ通信エラー " & rtn & " リトライ回数=" & CStr(iRetry)
+                        sMsg = "データ通信エラー " & rtn & " リトライ回数=" & iRetry
                     End If
                 Else
                     sMsg = sOkMsg
@@ -178,9 +178,9 @@ Partial Public Class frmMain
                 If CLng(FM_SD.R_INTERVAL) < 60 Then
                     mnuDeltaAirInterval.Text = "測定間隔：" & FM_SD.R_INTERVAL & "sec"
                 ElseIf CLng(FM_SD.R_INTERVAL) < 3600 Then
-                    mnuDeltaAirInterval.Text = "測定間隔：" & CStr(CLng(FM_SD.R_INTERVAL) / 60) & "min"
+                    mnuDeltaAirInterval.Text = "測定間隔：" & CLng(FM_SD.R_INTERVAL) / 60 & "min"
                 ElseIf CLng(FM_SD.R_INTERVAL) >= 3600 Then
-                    mnuDeltaAirInterval.Text = "測定間隔：" & CStr(CLng(FM_SD.R_INTERVAL) / 3600) & "hour"
+                    mnuDeltaAirInterval.Text = "測定間隔：" & CLng(FM_SD.R_INTERVAL) / 3600 & "hour"
                 End If
                 mnuDeltaAirStart.Text = "測定開始：" & FM_SD.R_MES_START_DATE & FM_SD.R_MES_START_TIME
                 mnuDeltaAirStop.Text = "測定停止：" & FM_SD.R_MES_STOP_DATE & FM_SD.R_MES_STOP_TIME

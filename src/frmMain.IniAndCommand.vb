@@ -7,30 +7,22 @@ Partial Public Class frmMain
     ''' </summary>
     Function CreateStrCommand(ByVal dat1 As String, ByVal dat2 As String, ByVal dat3 As String) As String
         Dim Chksum As String = ""
-        Dim ret As String
 
         ' Comparing a String with 10 converts the string to a number, so a non-numeric argument
         ' throws here. Values below 10 get a leading zero; "10" and above pass through unchanged.
         If (dat1 < 10) Then
             dat1 = "0" & dat1
-        Else
-            Dim stemp As String = dat1
         End If
         If (dat2 < 10) Then
             dat2 = "0" & dat2
-        Else
-            Dim stemp As String = dat2
         End If
         If (dat3 < 10) Then
             dat3 = "0" & dat3
-        Else
-            Dim stemp As String = dat3
         End If
 
         ' The order dat1, dat2, dat3 sets the field positions after the prefix, so callers must
         ' pass the fields in that order.
-        ret = "0200" & dat1 & dat2 & dat3 & Chksum
-        Return ret
+        Return "0200" & dat1 & dat2 & dat3 & Chksum
         '%1 = 02 ，%2升温時間，%3 = 0 固定、 %4 = チェックサム
     End Function
 

@@ -13,9 +13,9 @@ Partial Public Class frmMain
     ''' and restarts polling.
     ''' </summary>
     Private Sub frmMain_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim SAVE_QUESTION_RESULT As DialogResult
-        SAVE_QUESTION_RESULT = MessageBox.Show("RALVONIA-PG-" & SOFT_VER & "を終了しますか？", "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
-        If SAVE_QUESTION_RESULT = System.Windows.Forms.DialogResult.Yes Then
+        Dim END_QUESTION_RESULT As DialogResult
+        END_QUESTION_RESULT = MessageBox.Show("RALVONIA-PG-" & SOFT_VER & "を終了しますか？", "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
+        If END_QUESTION_RESULT = System.Windows.Forms.DialogResult.Yes Then
             STATE_TEXT = "終了処理中"
             timSaveTimeState.Enabled = False
             CONNECT_FLAG = False
@@ -179,7 +179,7 @@ Partial Public Class frmMain
         Dim DATE_YY As Integer
         Dim DATE_DD As Integer
         Dim DATE_TOTAL As Integer
-        Dim WDT As Date
+        Dim RTC_SET_DATE As Date
 
         STR_RTN = FM_SD.fncReadBeforeChk()
         If STR_RTN = "OK" Then
@@ -187,21 +187,21 @@ Partial Public Class frmMain
             If STR_RTN = "OK" Then
                 ' The logger's stored clock-setting date is parsed as midnight of that day, so
                 ' only the year, month and day count toward the drift estimate.
-                WDT = CDate(FM_SD.R_RTC_SET_DATE & " 00:00:00")
+                RTC_SET_DATE = CDate(FM_SD.R_RTC_SET_DATE & " 00:00:00")
                 ' Each whole year apart adds 12 to the total.
-                If WDT.Year < Now.Year Then
-                    DATE_YY = Now.Year - WDT.Year
+                If RTC_SET_DATE.Year < Now.Year Then
+                    DATE_YY = Now.Year - RTC_SET_DATE.Year
                     DATE_YY = DATE_YY * 12
                 End If
                 ' The month difference is added whenever the months differ, so a clock set in
                 ' December of the year before adds 12 - 11 = 1. Days are added only when the stored
                 ' month is earlier than the current month; the same month adds nothing for them.
-                If WDT.Month <> Now.Month Then
-                    DATE_MM = Now.Month - WDT.Month
+                If RTC_SET_DATE.Month <> Now.Month Then
+                    DATE_MM = Now.Month - RTC_SET_DATE.Month
                     DATE_MM = DATE_MM
                 End If
-                If WDT.Month < Now.Month Then
-                    DATE_DD = Now.Day - WDT.Day
+                If RTC_SET_DATE.Month < Now.Month Then
+                    DATE_DD = Now.Day - RTC_SET_DATE.Day
                     ' Days are scaled to months and stored as an Integer with round-half-to-even.
                     ' For example, 15 days gives 15 / 30 = 0.5, which rounds to 0.
                     DATE_DD = DATE_DD / 30
@@ -213,7 +213,7 @@ Partial Public Class frmMain
                 ' shown.
                 R_RTC_SET_DATE_FLAG = True
                 If DATE_TOTAL >= 1 Then
-                    MessageBox.Show("前回センサの時計設定日：" & WDT.ToString("yy/MM/dd") & Chr(13) & "センサの時間が" & DATE_TOTAL & "分以上ずれている可能性があります。" & Chr(13) & "「PCの時間が正確であること」を確認して、" & Chr(13) & "「設定」→「センサの時間をPCの時間に合わせる」を行って下さい。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show("前回センサの時計設定日：" & RTC_SET_DATE.ToString("yy/MM/dd") & Chr(13) & "センサの時間が" & DATE_TOTAL & "分以上ずれている可能性があります。" & Chr(13) & "「PCの時間が正確であること」を確認して、" & Chr(13) & "「設定」→「センサの時間をPCの時間に合わせる」を行って下さい。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
             End If
         End If
@@ -226,7 +226,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub IniStart()
         Dim ret As Integer
-        Dim x As String
+        Dim iniValue As String
 
 
         If System.IO.Directory.Exists(Application.CommonAppDataPath) = False Then
@@ -262,34 +262,34 @@ Partial Public Class frmMain
         Else
             ' Only "0" or "1" changes the search mode. Any other value leaves both the radio
             ' buttons and HOW_CONNECT as they were.
-            ret = IniRead("Setting", "HowPortSearch", x)
-            If x = "0" Then
+            ret = IniRead("Setting", "HowPortSearch", iniValue)
+            If iniValue = "0" Then
                 FM_SC.rdbComSelAuto.Checked = True
                 FM_SD.HOW_CONNECT = False
-            ElseIf (x = "1") Then
+            ElseIf (iniValue = "1") Then
                 FM_SC.rdbComSelManu.Checked = True
                 FM_SD.HOW_CONNECT = True
             End If
-            ret = IniRead("Setting", "DeviceName", x) 'シリアルポートのデバイス名セット
-            FM_SC.txtDeviceName.Text = Trim(x)
-            FM_SD.DEVICE_NAME = Trim(x)
-            ret = IniRead("Setting", "ComPort", x) 'COMポートの設定値を読む
-            FM_SC.cmbComNo.Text = Trim(x)
-            FM_SD.COM_PORT = Trim(x)
-            ret = IniRead("Setting", "IniDirectory", x) 'ファイルオープン時init値
+            ret = IniRead("Setting", "DeviceName", iniValue) 'シリアルポートのデバイス名セット
+            FM_SC.txtDeviceName.Text = Trim(iniValue)
+            FM_SD.DEVICE_NAME = Trim(iniValue)
+            ret = IniRead("Setting", "ComPort", iniValue) 'COMポートの設定値を読む
+            FM_SC.cmbComNo.Text = Trim(iniValue)
+            FM_SD.COM_PORT = Trim(iniValue)
+            ret = IniRead("Setting", "IniDirectory", iniValue) 'ファイルオープン時init値
             ' An empty folder setting falls back to the root of drive C.
-            If x = "" Then
-                x = "C:\"
+            If iniValue = "" Then
+                iniValue = "C:\"
             End If
-            FM_SD.INI_DIRECTORY = Trim(x)
+            FM_SD.INI_DIRECTORY = Trim(iniValue)
 
-            ret = IniRead("Setting", "DeltaAirRun", x) 'ファイル測定時1
-            If x = "0" Then
-            ElseIf x = "1" Then
+            ret = IniRead("Setting", "DeltaAirRun", iniValue) 'ファイル測定時1
+            If iniValue = "0" Then
+            ElseIf iniValue = "1" Then
             End If
             ' DeltaAirRun is read, but the flag is always cleared whatever the file holds.
             DELTA_AIR_RUN_FLAG = False
-            ret = IniRead("Setting", "HowPortSearch", x)
+            ret = IniRead("Setting", "HowPortSearch", iniValue)
         End If
     End Sub
     ''' <summary>

@@ -82,8 +82,8 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Shows the state text in black and resets every sensor readout to "-".
     ''' </summary>
-    Private Sub subStateDisp(s As String)
-        lblState.Text = s
+    Private Sub subStateDisp(stateText As String)
+        lblState.Text = stateText
         lblState.ForeColor = Color.Black
         lblNowPress.Text = "-"
         lblNowTemp.Text = "-"
@@ -263,13 +263,9 @@ Partial Public Class frmMain
                 timDataRead.Enabled = False '状態表示タイマストップ
                 subStateDisp("測定停止")
                 STATE_TEXT = "測定停止"
-                Dim dret As DialogResult
-                dret = MessageBox.Show("測定停止しますか？", "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
-                If dret = System.Windows.Forms.DialogResult.Yes Then
+                If MessageBox.Show("測定停止しますか？", "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                     STATE_TEXT = "データ受信中"
-                    Dim Rtn As String
-                    Rtn = FM_SD.fncMesStopW()
-                    If Rtn <> "OK" Then
+                    If FM_SD.fncMesStopW() <> "OK" Then
                         MessageBox.Show("センサと通信出来ません。再度センサをクレイドルに挿し直して下さい。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         ' A failed stop command restarts polling here, before the common error
                         ' handler.

@@ -27,8 +27,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub timDataRead_Tick(sender As Object, e As EventArgs) Handles timDataRead.Tick  'クレイドルに挿されている時（常時チェック）
         Dim ret_text As String
-        Dim R_DateTime, R_DateTime1, R_DateTime2 As DateTime
-        Dim R_StopTypeCustomer As Boolean
+        Dim R_DateTime, R_StopDateTime, R_NowDateTime As DateTime
+        Dim R_RESERVED As Boolean
 
         'この上を通ってから
         TIM_DATA_READ_END_FLAG = False  'データ取得中
@@ -120,8 +120,7 @@ Partial Public Class frmMain
             If ret_text = "OK" Then
                 ' State codes: "00" stopped, "01" and "03" measuring, "02" reserved. Recovery,
                 ' clock adjustment and the earlier-data menu are enabled only when stopped.
-                ' R_StopTypeCustomer is True only when reserved, which later forces the start time
-                ' to "-".
+                ' R_RESERVED later forces the start time to "-".
                 If FM_SD.R_STATE = "00" Then
                     DISP_STATE = "停止中"
                     DISP_END_TYPE = "-"
@@ -130,14 +129,14 @@ Partial Public Class frmMain
                     mnuAdjustRtc.Enabled = True
                     mnuBeforeData.Enabled = True
                     mnuDataSave.Text = "測定データ回収"
-                    R_StopTypeCustomer = False
+                    R_RESERVED = False
                 ElseIf FM_SD.R_STATE = "01" Then
                     DISP_STATE = "測定中"
                     mnuMesureStart.Text = "測定停止"
                     mnuDataSave.Enabled = False
                     mnuAdjustRtc.Enabled = False
                     mnuBeforeData.Enabled = False
-                    R_StopTypeCustomer = False
+                    R_RESERVED = False
                 ElseIf FM_SD.R_STATE = "02" Then
                     DISP_STATE = "予約中 "
                     Dim R_RESERVE_TIME As String
@@ -165,14 +164,14 @@ Partial Public Class frmMain
                     mnuDataSave.Enabled = False
                     mnuAdjustRtc.Enabled = False
                     mnuBeforeData.Enabled = False
-                    R_StopTypeCustomer = True
+                    R_RESERVED = True
                 ElseIf FM_SD.R_STATE = "03" Then
                     DISP_STATE = "測定中"
                     mnuMesureStart.Text = "測定停止"
                     mnuDataSave.Enabled = False
                     mnuAdjustRtc.Enabled = False
                     mnuBeforeData.Enabled = False
-                    R_StopTypeCustomer = False
+                    R_RESERVED = False
                 End If
             Else
                 Call subDataReadErrProc()
@@ -213,8 +212,8 @@ Partial Public Class frmMain
 
                 ' The stop date and time are joined and parsed by CDate under the current culture,
                 ' then reformatted for display.
-                R_DateTime1 = CDate(FM_SD.R_STOP_YMD & " " & FM_SD.R_STOP_HM)
-                DISP_END_TYPE = "指定日時 " & R_DateTime1.ToString("yyyy/MM/dd  HH:mm")
+                R_StopDateTime = CDate(FM_SD.R_STOP_YMD & " " & FM_SD.R_STOP_HM)
+                DISP_END_TYPE = "指定日時 " & R_StopDateTime.ToString("yyyy/MM/dd  HH:mm")
 
             ElseIf FM_SD.R_STOP_MODE = "02" Then         '終了指定データ数
                 If CLICK_FLAG = False And TIM_DATA_READ_FLAG = True Then        'クリック時以外動く
@@ -279,8 +278,8 @@ Partial Public Class frmMain
                 ' then keep their previous values and polling carries on. A failed read still goes
                 ' to the error path.
                 On Error GoTo L0
-                R_DateTime2 = CDate(FM_SD.R_NOW_TIME)
-                DISP_DATETIME = R_DateTime2.ToString("yyyy/MM/dd  HH:mm")
+                R_NowDateTime = CDate(FM_SD.R_NOW_TIME)
+                DISP_DATETIME = R_NowDateTime.ToString("yyyy/MM/dd  HH:mm")
 
                 mnuRtcTime.Text = "センサ内蔵時計の時間：" & DISP_DATETIME
 
@@ -299,11 +298,11 @@ L0:
         If CLICK_FLAG = False And TIM_DATA_READ_FLAG = True Then
             ret_text = FM_SD.fncMesCtRamR()
             If ret_text = "OK" Then
-                Dim R_MEMORY_TEXT As Double
+                Dim MEMORY_PERCENT As Double
                 ' Memory used as a share of 32000 records. For example, R_MES_CT "8000" gives 25,
                 ' shown as 25%(8000/32000データ).
-                R_MEMORY_TEXT = CDbl(Trim(FM_SD.R_MES_CT)) * 100 / 32000                  '（32000データ）
-                DISP_MEMORY = ToRoundDown(R_MEMORY_TEXT, 1) & "%(" & FM_SD.R_MES_CT & "/32000データ)"
+                MEMORY_PERCENT = CDbl(Trim(FM_SD.R_MES_CT)) * 100 / 32000                  '（32000データ）
+                DISP_MEMORY = ToRoundDown(MEMORY_PERCENT, 1) & "%(" & FM_SD.R_MES_CT & "/32000データ)"
             Else
                 Call subDataReadErrProc()
                 Exit Sub
@@ -314,14 +313,14 @@ L0:
         If CLICK_FLAG = False And TIM_DATA_READ_FLAG = True Then
             ret_text = FM_SD.fncTotalCtR()
             If ret_text = "OK" Then
-                Dim R_BATTERY_TEXT As Double
-                Dim BATTERY_TEXT As String
-                BATTERY_TEXT = Trim(FM_SD.R_TOTAL_CT)         '電池使用量
+                Dim BATTERY_PERCENT As Double
+                Dim TOTAL_CT_TEXT As String
+                TOTAL_CT_TEXT = Trim(FM_SD.R_TOTAL_CT)         '電池使用量
                 ' Remaining battery = 100 − used count × 100 / 1500000. For example, 300000 gives
                 ' "80.0%". A count above 1500000 gives a negative percentage, because nothing
                 ' clamps it.
-                R_BATTERY_TEXT = 100 - CInt(BATTERY_TEXT) * 100 / 1500000        'フル使用のデータ数は1500000
-                DISP_BATTERY = Format(R_BATTERY_TEXT, "0.0") & "%"
+                BATTERY_PERCENT = 100 - CInt(TOTAL_CT_TEXT) * 100 / 1500000        'フル使用のデータ数は1500000
+                DISP_BATTERY = Format(BATTERY_PERCENT, "0.0") & "%"
             Else
                 Call subDataReadErrProc()
                 Exit Sub
@@ -333,7 +332,7 @@ L0:
             Dim R_STR_DATE As String
             ret_text = FM_SD.fncMesStartDateNowR
             ' In the reserved state the start time shows "-" whatever the date read returned.
-            If R_StopTypeCustomer = True Then
+            If R_RESERVED = True Then
                 DISP_START = "-"
             Else
                 If ret_text = "OK" Then
@@ -802,10 +801,8 @@ L0:
         objFdlg.RestoreDirectory = True
         objFdlg.ShowHelp = False
         objFdlg.CreatePrompt = False
-        Dim N_DLG_RESULT As DialogResult = objFdlg.ShowDialog()
-
         '選択されたならば
-        If (N_DLG_RESULT = DialogResult.OK) Then
+        If objFdlg.ShowDialog() = DialogResult.OK Then
             '.csvファイルに移し変え
 
             Try

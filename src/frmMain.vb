@@ -190,7 +190,7 @@ Partial Public Class frmMain
     '##############################
     'Api settings
     '##############################
-    'For Initial File Read
+    'For INI file read
     Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Int32, ByVal lpFileName As String) As Int32
     ''' <summary>
     ''' GetPrivateProfileInt returns nDefault when the section or key is missing from the file.
@@ -201,7 +201,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Declare Function GetPrivateProfileInt Lib "kernel32" Alias "GetPrivateProfileIntA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal nDefault As Int32, ByVal lpFileName As String) As Int32
 
-    'For Initial File Write
+    'For INI file write
     Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Int32
 
 End Class

@@ -325,9 +325,9 @@ Partial Public Class frmSettingDetail
             If CLng(R_INTERVAL) < 60 Then
                 lblIntervalR.Text = R_INTERVAL & "sec"
             ElseIf CLng(R_INTERVAL) < 3600 Then
-                lblIntervalR.Text = CStr(CLng(R_INTERVAL) / 60) & "min"
+                lblIntervalR.Text = CLng(R_INTERVAL) / 60 & "min"
             ElseIf CLng(R_INTERVAL) >= 3600 Then
-                lblIntervalR.Text = CStr(CLng(R_INTERVAL) / 3600) & "hour"
+                lblIntervalR.Text = CLng(R_INTERVAL) / 3600 & "hour"
             End If
         Else
             lblIntervalR.Text = DUM

@@ -10,14 +10,12 @@ Partial Public Class frmSettingDetail
         ByVal Key As String, _
         ByVal Value As String _
     ) As Integer
-        Dim ret As Integer
         Dim Path As String
         ' Application.CommonAppDataPath includes the company, product and version, so each version
         ' gets its own shared settings.ini.
         Path = Application.CommonAppDataPath & "\setting.ini"
 
-        ret = WritePrivateProfileString(Section, Key, Value, Path)
-        Return ret
+        Return WritePrivateProfileString(Section, Key, Value, Path)
     End Function
 
     Private Function IniRead(ByVal Section As String, _
@@ -26,7 +24,6 @@ Partial Public Class frmSettingDetail
     ) As String
         Dim Buf As String
         Dim Ret As Integer
-        Dim temp As String
         Dim [Default] As String
         Dim length As Integer
         Dim Path As String
@@ -40,8 +37,7 @@ Partial Public Class frmSettingDetail
 
         ' Returns the number of characters copied, which is 0 when the key is missing.
         Ret = GetPrivateProfileString(Section, Key, [Default], Buf, length, Path)
-        temp = Buf.Substring(0, InStr(Buf, Chr(0)) - 1)
-        Value = temp
+        Value = Buf.Substring(0, InStr(Buf, Chr(0)) - 1)
 
         Return Ret
     End Function
@@ -123,7 +119,7 @@ Partial Public Class frmSettingDetail
 
     End Function
 
-    Public Function fncCradleConnectCheck(ByVal com_com As Boolean, ByVal com As String, ByVal device As String) As Boolean
+    Public Function fncCradleConnectCheck(ByVal manualPort As Boolean, ByVal com As String, ByVal device As String) As Boolean
 
         Dim ret As Boolean
         Dim i As Integer
@@ -132,10 +128,10 @@ Partial Public Class frmSettingDetail
         Dim comInt As Integer
         Dim end_mark As Integer
         Dim start_mark As Integer
-        Dim port As String
+        Dim deviceNames As String
         Dim check_com_port As String
 
-        If (com_com = False) Then
+        If (manualPort = False) Then
 
             ' A port that is already open is reused as it is, without checking its name.
             If (srlSenser.IsOpen = False) Then
@@ -144,23 +140,23 @@ Partial Public Class frmSettingDetail
                     Return False
                 End If
 
-                port = FindComPortFromKey(device)
+                deviceNames = FindComPortFromKey(device)
 
                 ' The port name is taken from between the last "(" and the last ")". For example,
                 ' "... (COM3)" gives "COM3". If several devices match, their names are joined by
                 ' line breaks and the last parentheses in the whole text win. The key may stand
                 ' anywhere in the name, as FindComPortFromKey matches it.
-                If (InStr(port, device) > 0) Then
+                If (InStr(deviceNames, device) > 0) Then
 
-                    For i = Len(device) + 1 To Len(port)
-                        If (Mid(port, i, 1) = "(") Then
+                    For i = Len(device) + 1 To Len(deviceNames)
+                        If (Mid(deviceNames, i, 1) = "(") Then
                             start_mark = i + 1
-                        ElseIf (Mid(port, i, 1) = ")") Then
+                        ElseIf (Mid(deviceNames, i, 1) = ")") Then
                             end_mark = i - 1
                         End If
                     Next
 
-                    check_com_port = Mid(port, start_mark, end_mark - start_mark + 1)
+                    check_com_port = Mid(deviceNames, start_mark, end_mark - start_mark + 1)
                     srlSenser.PortName = check_com_port
                     If (srlSenser.IsOpen = False) Then
                         Try
@@ -175,7 +171,7 @@ Partial Public Class frmSettingDetail
 
             End If
 
-        ElseIf (com_com = True) Then
+        ElseIf (manualPort = True) Then
 
             If (srlSenser.IsOpen = False) Then
 
@@ -296,29 +292,26 @@ Partial Public Class frmSettingDetail
     ''' &amp; data1. Any exception, including a reply shorter than four bytes that makes Substring
     ''' throw, becomes "SERIAL_EXCEPTION".
     ''' </summary>
-    Private Function fncCmdSend(ByVal data0 As String, ByVal data1 As String, ByVal data2 As String, ByVal data3 As String, ByVal data4 As String, ByVal x As Integer) As String
+    Private Function fncCmdSend(ByVal data0 As String, ByVal data1 As String, ByVal data2 As String, ByVal data3 As String, ByVal data4 As String, ByVal recByte As Integer) As String
 
         Dim ret As String
         Dim retCheckSum As String
-        Dim sum As Integer
+        Dim sentCmd As Integer
         Dim recCmd As Integer
         Dim r_data1 As Integer
         Dim r_data2 As Integer
         Dim r_data3 As Integer
         Dim r_data4 As Integer
         Dim checkSum As Integer
-        Dim byteArray(5) As String
+        Dim hexArray(5) As String
         Dim BAD_RS232_REC_DATA As String
-        Dim WANT_CMD As String
+        Dim TIME_OUT_ERR As String
         Dim i As Integer
-        Dim CHECK_SUM As String
-        Dim OK As String
+        Dim CHECK_SUM_ERR As String
 
-        WANT_CMD = "REC_TIME_OUT_" & data1
+        TIME_OUT_ERR = "REC_TIME_OUT_" & data1
         BAD_RS232_REC_DATA = "REC_DATA_ERR_" & data1
-        CHECK_SUM = "REC_CHECK_SUM_" & data1
-
-        OK = "OK"
+        CHECK_SUM_ERR = "REC_CHECK_SUM_" & data1
 
         Try
 
@@ -329,23 +322,23 @@ Partial Public Class frmSettingDetail
             ' DTR stays low while the frame is written and goes high only after the last byte.
             srlSenser.DtrEnable = False
 
-            byteArray(0) = data0
-            byteArray(1) = data1
-            byteArray(2) = data2
-            byteArray(3) = data3
-            byteArray(4) = data4
+            hexArray(0) = data0
+            hexArray(1) = data1
+            hexArray(2) = data2
+            hexArray(3) = data3
+            hexArray(4) = data4
             ' The checksum covers the command and the three data bytes but not STX.
-            byteArray(5) = CheckSumCreate(CInt("&H" & data1), CInt("&H" & data2), CInt("&H" & data3), CInt("&H" & data4))
+            hexArray(5) = CheckSumCreate(CInt("&H" & data1), CInt("&H" & data2), CInt("&H" & data3), CInt("&H" & data4))
 
             Dim sendByteArray(5) As Byte
 
             For i = 0 To 5
-                sendByteArray(i) = CByte("&H" & byteArray(i))
+                sendByteArray(i) = CByte("&H" & hexArray(i))
                 Call Thread.Sleep(10)
             Next
 
             For i = 0 To 5
-                fncRS232_Send(byteArray(i))
+                fncRS232_Send(hexArray(i))
                 Call Thread.Sleep(5)
             Next
 
@@ -353,16 +346,16 @@ Partial Public Class frmSettingDetail
 
             Call Thread.Sleep(10)
 
-            ret = RS232_Rec(1000, x)
+            ret = RS232_Rec(1000, recByte)
 
             If (ret = "REC_TIME_OUT") Then
-                fncCmdSend = WANT_CMD
+                fncCmdSend = TIME_OUT_ERR
                 Exit Function
             End If
 
             ' The reply checksum is computed from the command that was sent plus the received
             ' command and first two data bytes. The fourth received byte must equal it.
-            sum = CInt("&H" & data1)
+            sentCmd = CInt("&H" & data1)
 
             If (IsNumeric("&H" & ret.Substring(0, 2)) = True) Then
                 recCmd = CInt("&H" & ret.Substring(0, 2))
@@ -392,10 +385,10 @@ Partial Public Class frmSettingDetail
                 Exit Function
             End If
 
-            checkSum = RecieveDataChkSum(sum, recCmd, r_data1, r_data2)
+            checkSum = RecieveDataChkSum(sentCmd, recCmd, r_data1, r_data2)
 
             If (checkSum <> r_data3) Then
-                fncCmdSend = CHECK_SUM
+                fncCmdSend = CHECK_SUM_ERR
                 Exit Function
             End If
 
@@ -404,7 +397,7 @@ Partial Public Class frmSettingDetail
 
             Call Thread.Sleep(10)
 
-            fncCmdSend = OK
+            fncCmdSend = "OK"
 
         Catch ex As Exception
             fncCmdSend = "SERIAL_EXCEPTION"
@@ -415,21 +408,21 @@ Partial Public Class frmSettingDetail
     ''' <summary>
     ''' Sends five bytes with no checksum and reads no reply. It always returns True.
     ''' </summary>
-    Public Function fncCmdSendTest(ByVal data0 As String, ByVal data1 As String, ByVal data2 As String, ByVal data3 As String, ByVal data4 As String, ByVal x As Integer) As Boolean
+    Public Function fncCmdSendTest(ByVal data0 As String, ByVal data1 As String, ByVal data2 As String, ByVal data3 As String, ByVal data4 As String, ByVal recByte As Integer) As Boolean
 
-        Dim byteArray(4) As String
+        Dim hexArray(4) As String
         Dim i As Integer
 
         srlSenser.DiscardInBuffer()
 
-        byteArray(0) = data0
-        byteArray(1) = data1
-        byteArray(2) = data2
-        byteArray(3) = data3
-        byteArray(4) = data4
+        hexArray(0) = data0
+        hexArray(1) = data1
+        hexArray(2) = data2
+        hexArray(3) = data3
+        hexArray(4) = data4
 
         For i = 0 To 4
-            fncRS232_Send(byteArray(i))
+            fncRS232_Send(hexArray(i))
             Call Thread.Sleep(1)
         Next
 
@@ -446,7 +439,7 @@ Partial Public Class frmSettingDetail
     ''' </summary>
     Private Function RS232_Rec(ByVal waittime As Integer, ByVal recbyte As Integer) As String
 
-        Dim v As String
+        Dim hexByte As String
         Dim cnt As Integer = 0
 
         RS232_Rec = ""
@@ -468,11 +461,11 @@ Partial Public Class frmSettingDetail
         ' Each byte becomes two hex digits. For example, 0x0A gives "0A", so a four-byte reply is
         ' eight characters.
         While (srlSenser.BytesToRead <> 0)
-            v = Trim(Hex(srlSenser.ReadByte))
-            If Len(v) = 1 Then
-                v = "0" + v
+            hexByte = Trim(Hex(srlSenser.ReadByte))
+            If Len(hexByte) = 1 Then
+                hexByte = "0" + hexByte
             End If
-            RS232_Rec = RS232_Rec + v
+            RS232_Rec = RS232_Rec + hexByte
         End While
 
         Return RS232_Rec
@@ -486,8 +479,7 @@ Partial Public Class frmSettingDetail
 
         Dim byteArray(1) As Byte
 
-        Dim strInHex As String = "&H" & data
-        byteArray(0) = CByte(strInHex)
+        byteArray(0) = CByte("&H" & data)
         Dim sjis As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
         Dim sjisString As String = sjis.GetString(byteArray)
         srlSenser.Write(byteArray, 0, 1) '書き込み

@@ -241,10 +241,10 @@ Partial Public Class frmSettingDetail
             DUM = fncStateAndReservTimeR()
             If DUM = "OK" Then
                 Dim RESERVE_YMD As String
-                Dim RESERVE_YMDT As String
+                Dim RESERVE_HM_TEXT As String
 
                 RESERVE_YMD = ""
-                RESERVE_YMDT = ""
+                RESERVE_HM_TEXT = ""
                 Select Case R_STATE
                     Case "00"
                         ''状態 00:停止中
@@ -255,17 +255,17 @@ Partial Public Class frmSettingDetail
                     Case "02"
                         ''状態 02:予約中
                         lblStatesR.Text = "予約あり時間まで待機中 "
-                        RESERVE_YMDT = R_RESERVE_TIME.Substring(0, 2) & ":" & R_RESERVE_TIME.Substring(2, 2) & "開始"
+                        RESERVE_HM_TEXT = R_RESERVE_TIME.Substring(0, 2) & ":" & R_RESERVE_TIME.Substring(2, 2) & "開始"
                     Case "03"
                         ''状態 03:測定中
                         lblStatesR.Text = "予約あり測定中 "
-                        RESERVE_YMDT = R_RESERVE_TIME.Substring(0, 2) & ":" & R_RESERVE_TIME.Substring(2, 2) & "開始"
+                        RESERVE_HM_TEXT = R_RESERVE_TIME.Substring(0, 2) & ":" & R_RESERVE_TIME.Substring(2, 2) & "開始"
                 End Select
                 ''予約日
                 DUM = fncReservYmdR()
                 If DUM = "OK" Then
                     RESERVE_YMD = "20" & R_RESERVE_YMD.Substring(0, 2) & "/" & R_RESERVE_YMD.Substring(2, 2) & "/" & R_RESERVE_YMD.Substring(4, 2)
-                    lblStatesR.Text = lblStatesR.Text & " " & RESERVE_YMD & " " & RESERVE_YMDT
+                    lblStatesR.Text = lblStatesR.Text & " " & RESERVE_YMD & " " & RESERVE_HM_TEXT
                 Else
                     lblStatesR.Text = DUM
                     btnSenserSettingRead.Enabled = True
@@ -627,13 +627,11 @@ Partial Public Class frmSettingDetail
     Public Function fncStopModeR() As String
         Dim OKNG As String
         Dim WK As String
-        Dim DUM As String
 
         OKNG = fncCmdSend(HEX_STX, HEX_STOP_MODE_R, "00", "00", "00", REC_DATA_BYTE)
 
         If OKNG <> "OK" Then
-            DUM = OKNG
-            fncStopModeR = DUM
+            fncStopModeR = OKNG
             Exit Function
         End If
         WK = REC_232C_DATA
@@ -649,7 +647,6 @@ Partial Public Class frmSettingDetail
 
         Dim OKNG As String
         Dim WK As String
-        Dim DUM As String
 
         ' The mode is sent with a leading "0", so WK_DATA is one character: "1" goes out as "01".
         ' The read-back must match the same two characters, or a COMP_ERR string naming this
@@ -659,15 +656,13 @@ Partial Public Class frmSettingDetail
         OKNG = fncCmdSend(HEX_STX, HEX_STOP_MODE_W, WK, "00", "00", REC_DATA_BYTE)
 
         If OKNG <> "OK" Then
-            DUM = OKNG
-            fncStopModeW = DUM
+            fncStopModeW = OKNG
             Exit Function
         Else
             OKNG = fncCmdSend(HEX_STX, HEX_STOP_MODE_R, "00", "00", "00", REC_DATA_BYTE)
 
             If OKNG <> "OK" Then
-                DUM = OKNG
-                fncStopModeW = DUM
+                fncStopModeW = OKNG
                 Exit Function
             Else
                 WK = REC_232C_DATA
@@ -718,8 +713,7 @@ Partial Public Class frmSettingDetail
         SD = SD1 & SD2
         OKNG = fncCmdSend(HEX_STX, HEX_STOP_DATA_CT_W, SD1, SD2, "00", REC_DATA_BYTE)
         If OKNG <> "OK" Then
-            DUM = OKNG
-            fncStopDataW = DUM
+            fncStopDataW = OKNG
             Exit Function
         End If
         OKNG1 = fncCmdSend(HEX_STX, HEX_STOP_DATA_CT_R, "00", "00", "00", REC_DATA_BYTE)
@@ -748,8 +742,7 @@ Partial Public Class frmSettingDetail
         OKNG = fncCmdSend(HEX_STX, HEX_STOP_DATA_CT_R, "00", "00", "00", REC_DATA_BYTE)
 
         If OKNG <> "OK" Then
-            DUM = OKNG
-            fncStopDataR = DUM
+            fncStopDataR = OKNG
             Exit Function
         End If
         DUM1 = REC_232C_DATA
@@ -848,7 +841,6 @@ Partial Public Class frmSettingDetail
         Dim wH As String
         Dim wM As String
         Dim OKNG As String
-        Dim DUM As String
 
         If Len(hour) = 1 Then
             wH = "0" & hour
@@ -865,15 +857,13 @@ Partial Public Class frmSettingDetail
         OKNG = fncCmdSend(HEX_STX, HEX_STOP_HM_W, wH, wM, "00", REC_DATA_BYTE)
 
         If OKNG <> "OK" Then
-            DUM = OKNG
-            fncStopHMW = DUM
+            fncStopHMW = OKNG
             Exit Function
         End If
         OKNG = fncCmdSend(HEX_STX, HEX_STOP_HM_R, "00", "00", "00", REC_DATA_BYTE)
 
         If OKNG <> "OK" Then
-            DUM = OKNG
-            fncStopHMW = DUM
+            fncStopHMW = OKNG
             Exit Function
         End If
         ' The write counts only when the read-back returns the same padded hour and minute.
@@ -886,7 +876,6 @@ Partial Public Class frmSettingDetail
     ''-------------------------------------------------------------------------
     ''測定開始(W)
     Public Function fncMesStartW() As String
-        Dim DUM As String
         Dim OKNG As String
 
         ' Firmware above 11 starts with parameter "01"; "10" and "11" start with "00".
@@ -898,8 +887,7 @@ Partial Public Class frmSettingDetail
         End If
 
         If OKNG <> "OK" Then
-            DUM = OKNG
-            fncMesStartW = DUM
+            fncMesStartW = OKNG
             Exit Function
         End If
 
@@ -934,15 +922,13 @@ Partial Public Class frmSettingDetail
     ''------------------------------------------------------------------------
     ''測定停止
     Public Function fncMesStopW() As String
-        Dim DUM As String
         Dim OKNG As String
 
         ' Stop takes no parameters; only the send result is checked, with no read-back.
         OKNG = fncCmdSend(HEX_STX, HEX_MES_STOP_W, "00", "00", "00", REC_DATA_BYTE)
 
         If OKNG <> "OK" Then
-            DUM = OKNG
-            fncMesStopW = DUM
+            fncMesStopW = OKNG
             Exit Function
         End If
         fncMesStopW = "OK"

@@ -14,15 +14,13 @@ Partial Public Class frmSettingDetail
             Return RETMSG
         End If
         T_CH_DATA = REC_232C_DATA
-        Dim TEST As String
-        Dim ONAMAE As String
+        Dim CODE_HEX As String
         Dim int_asc1 As Integer 'Integer
-        TEST = Mid(T_CH_DATA, 1, 2)
+        CODE_HEX = Mid(T_CH_DATA, 1, 2)
         ' The first two hex digits are a character code. For example, "41" becomes "A". Only that
         ' one character is kept.
-        int_asc1 = Val("&H" & TEST)
-        ONAMAE = (Convert.ToChar(int_asc1))
-        R_TITEN1 = ONAMAE
+        int_asc1 = Val("&H" & CODE_HEX)
+        R_TITEN1 = Convert.ToChar(int_asc1)
         Return "OK"
     End Function
 
@@ -47,12 +45,12 @@ Partial Public Class frmSettingDetail
     ''' <summary> 
     ''' テーブル1の１文字１文字読み込み
     ''' </summary> 
-    Public Function fncTiten1_20R(ByVal mojisu As String) As String
+    Public Function fncTiten1_20R(ByVal mojime As String) As String
         Dim RETMSG As String
         Dim HEX_DAT As String
         Dim int_asc1 As Integer 'Integer   
         '16進変換
-        HEX_DAT = Hex(mojisu)
+        HEX_DAT = Hex(mojime)
         If Len(HEX_DAT) = 1 Then
             HEX_DAT = "0" & HEX_DAT
         End If
@@ -92,12 +90,12 @@ Partial Public Class frmSettingDetail
     ''' <summary> 
     ''' 現在メモリーのテーブル1の1文字の文字数
     ''' </summary> 
-    Public Function fncTiten1_Now_20R(ByVal mojisu As String) As String
+    Public Function fncTiten1_Now_20R(ByVal mojime As String) As String
         Dim RETMSG As String
         Dim HEX_DAT As String
         Dim int_asc1 As Integer 'Integer   
         '16進変換
-        HEX_DAT = Hex(mojisu)
+        HEX_DAT = Hex(mojime)
         If Len(HEX_DAT) = 1 Then
             HEX_DAT = "0" & HEX_DAT
         End If
@@ -119,14 +117,12 @@ Partial Public Class frmSettingDetail
     ''' </summary> 
     Public Function fncTiten2R() As String
         Dim RETMSG, T_CH_DATA As String
-        Dim WK_TITEN2 As String
         RETMSG = fncCmdSend(HEX_STX, HEX_TITEN2_R, R_NOW_MEMORY_CMD, "00", "00", REC_DATA_BYTE)
         If RETMSG <> "OK" Then
             Return RETMSG
         End If
         T_CH_DATA = REC_232C_DATA
-        WK_TITEN2 = Mid(T_CH_DATA, 1, 2)
-        R_TITEN2 = WK_TITEN2
+        R_TITEN2 = Mid(T_CH_DATA, 1, 2)
         Return "OK"
     End Function
 
@@ -254,7 +250,6 @@ Partial Public Class frmSettingDetail
     ''' </summary> 
     Public Function fncReservYmdR() As String
         Dim RETMSG, T_CH_DATA As String
-        Dim WK_RESERV_YMD As String
 
         RETMSG = fncCmdSend(HEX_STX, HEX_RESERVE_YMD_R, "00", "00", "00", REC_DATA_BYTE)
         If RETMSG <> "OK" Then
@@ -262,8 +257,7 @@ Partial Public Class frmSettingDetail
         End If
         T_CH_DATA = REC_232C_DATA
         ' The reservation start date is kept as six characters with no separators.
-        WK_RESERV_YMD = Mid(T_CH_DATA, 1, 6)
-        R_RESERVE_YMD = WK_RESERV_YMD
+        R_RESERVE_YMD = Mid(T_CH_DATA, 1, 6)
 
         Return "OK"
     End Function
@@ -275,23 +269,23 @@ Partial Public Class frmSettingDetail
     ''' </summary> 
     Public Function fncMesCtRamR() As String
         Dim RETMSG, T_CH_DATA As String
-        Dim int_asc2, int_asc3 As Integer
-        Dim ONAMAE, ONAMAE2 As String
-        Dim tmp_int As Integer
+        Dim low_byte, total As Integer
+        Dim HIGH_HEX, LOW_HEX As String
+        Dim high_part As Integer
 
         RETMSG = fncCmdSend(HEX_STX, HEX_MESURE_CT_RAM_R, "00", "00", "00", REC_DATA_BYTE)
         If RETMSG <> "OK" Then
             Return RETMSG
         End If
         T_CH_DATA = REC_232C_DATA
-        ONAMAE = Mid(T_CH_DATA, 1, 2)
-        ONAMAE2 = Mid(T_CH_DATA, 3, 2)
+        HIGH_HEX = Mid(T_CH_DATA, 1, 2)
+        LOW_HEX = Mid(T_CH_DATA, 3, 2)
         ' The count is two bytes with the high byte first. For example, "01F4" gives 1 × 256 + 244
         ' = 500. Trim turns the number into the string "500".
-        tmp_int = (Val("&H" & ONAMAE)) * (256)
-        int_asc2 = Val("&H" & ONAMAE2)
-        int_asc3 = tmp_int + int_asc2
-        R_MES_CT = Trim(int_asc3)
+        high_part = (Val("&H" & HIGH_HEX)) * (256)
+        low_byte = Val("&H" & LOW_HEX)
+        total = high_part + low_byte
+        R_MES_CT = Trim(total)
         Return "OK"
     End Function
 
@@ -300,21 +294,21 @@ Partial Public Class frmSettingDetail
     ''' </summary> 
     Public Function fncMesCtR() As String
         Dim RETMSG, T_CH_DATA As String
-        Dim int_asc2, int_asc3 As Integer
-        Dim ONAMAE, ONAMAE2 As String
-        Dim tmp_int As Integer
+        Dim low_byte, total As Integer
+        Dim HIGH_HEX, LOW_HEX As String
+        Dim high_part As Integer
 
         RETMSG = fncCmdSend(HEX_STX, HEX_MESURE_CT_R, R_NOW_MEMORY_CMD, "00", "00", REC_DATA_BYTE)
         If RETMSG <> "OK" Then
             Return RETMSG
         End If
         T_CH_DATA = REC_232C_DATA
-        ONAMAE = Mid(T_CH_DATA, 1, 2)
-        ONAMAE2 = Mid(T_CH_DATA, 3, 2)
-        tmp_int = (Val("&H" & ONAMAE)) * (256)
-        int_asc2 = Val("&H" & ONAMAE2)
-        int_asc3 = tmp_int + int_asc2
-        R_MES_CT = Trim(int_asc3)
+        HIGH_HEX = Mid(T_CH_DATA, 1, 2)
+        LOW_HEX = Mid(T_CH_DATA, 3, 2)
+        high_part = (Val("&H" & HIGH_HEX)) * (256)
+        low_byte = Val("&H" & LOW_HEX)
+        total = high_part + low_byte
+        R_MES_CT = Trim(total)
         Return "OK"
     End Function
 
@@ -325,7 +319,6 @@ Partial Public Class frmSettingDetail
     ''' </summary>
     Public Function fncNowMemoryR() As String
         Dim RETMSG, T_CH_DATA As String
-        Dim ONAMAE As String
         RETMSG = fncCmdSend(HEX_STX, HEX_MEMORY_R, "00", "00", "00", REC_DATA_BYTE)
         If RETMSG <> "OK" Then
             Return RETMSG
@@ -333,8 +326,7 @@ Partial Public Class frmSettingDetail
         T_CH_DATA = REC_232C_DATA
         ' Substring throws if the reply is shorter than six characters, while Mid elsewhere
         ' returns whatever is there.
-        ONAMAE = T_CH_DATA.Substring(0, 6)
-        R_NOW_MEMORY = ONAMAE
+        R_NOW_MEMORY = T_CH_DATA.Substring(0, 6)
 
         Return "OK"
 
@@ -346,18 +338,18 @@ Partial Public Class frmSettingDetail
     ''' </summary>
     Public Function fncBatR() As String
         Dim RETMSG, T_CH_DATA As String
-        Dim ONAMAE As String
+        Dim BAT_HEX As String
         RETMSG = fncCmdSend(HEX_STX, HEX_BATTERY_R, "00", "00", "00", REC_DATA_BYTE)
         If RETMSG <> "OK" Then
             Return RETMSG
         End If
         T_CH_DATA = REC_232C_DATA
 
-        ONAMAE = Mid(T_CH_DATA, 1, 2)
+        BAT_HEX = Mid(T_CH_DATA, 1, 2)
 
         ' Only "00" counts as OK. Any other code, or a reply shorter than two characters, gives
         ' "NG".
-        If ONAMAE = "00" Then
+        If BAT_HEX = "00" Then
             R_NOW_BAT = "OK"
         Else
             R_NOW_BAT = "NG"   '2013/10/22
@@ -374,23 +366,23 @@ Partial Public Class frmSettingDetail
     ''' </summary> 
     Public Function fncIntervalR() As String     '2014/11/25
         Dim RETMSG, T_CH_DATA As String
-        Dim int_asc2, int_asc3 As Integer
-        Dim ONAMAE, ONAMAE2 As String
-        Dim tmp_int As Integer
+        Dim low_byte, total As Integer
+        Dim HIGH_HEX, LOW_HEX As String
+        Dim high_part As Integer
 
         RETMSG = fncCmdSend(HEX_STX, HEX_INTERVAL_R, R_NOW_MEMORY_CMD, "00", "00", REC_DATA_BYTE)
         If RETMSG <> "OK" Then
             Return RETMSG
         End If
         T_CH_DATA = REC_232C_DATA
-        ONAMAE = Mid(T_CH_DATA, 1, 2)
-        ONAMAE2 = Mid(T_CH_DATA, 3, 2)
+        HIGH_HEX = Mid(T_CH_DATA, 1, 2)
+        LOW_HEX = Mid(T_CH_DATA, 3, 2)
         ' Two bytes, high byte first, as in the measurement count. For example, "0E10" gives 14 ×
         ' 256 + 16 = 3600. The value is stored as a string because R_INTERVAL is a String.
-        tmp_int = Val("&H" & ONAMAE) * 256
-        int_asc2 = Val("&H" & ONAMAE2)
-        int_asc3 = tmp_int + int_asc2
-        R_INTERVAL = int_asc3
+        high_part = Val("&H" & HIGH_HEX) * 256
+        low_byte = Val("&H" & LOW_HEX)
+        total = high_part + low_byte
+        R_INTERVAL = total
         Return "OK"
     End Function
 
@@ -400,21 +392,21 @@ Partial Public Class frmSettingDetail
     ''' </summary> 
     Public Function fncIntervalNowR() As String     '2014/11/25
         Dim RETMSG, T_CH_DATA As String
-        Dim int_asc2, int_asc3 As Integer
-        Dim ONAMAE, ONAMAE2 As String
-        Dim tmp_int As Integer
+        Dim low_byte, total As Integer
+        Dim HIGH_HEX, LOW_HEX As String
+        Dim high_part As Integer
 
         RETMSG = fncCmdSend(HEX_STX, HEX_INTERVAL_NOW_R, "00", "00", "00", REC_DATA_BYTE)
         If RETMSG <> "OK" Then
             Return RETMSG
         End If
         T_CH_DATA = REC_232C_DATA
-        ONAMAE = Mid(T_CH_DATA, 1, 2)
-        ONAMAE2 = Mid(T_CH_DATA, 3, 2)
-        tmp_int = Val("&H" & ONAMAE) * 256
-        int_asc2 = Val("&H" & ONAMAE2)
-        int_asc3 = tmp_int + int_asc2
-        R_INTERVAL = int_asc3
+        HIGH_HEX = Mid(T_CH_DATA, 1, 2)
+        LOW_HEX = Mid(T_CH_DATA, 3, 2)
+        high_part = Val("&H" & HIGH_HEX) * 256
+        low_byte = Val("&H" & LOW_HEX)
+        total = high_part + low_byte
+        R_INTERVAL = total
         Return "OK"
     End Function
 

@@ -14,13 +14,13 @@ Partial Public Class frmSettingDetail
         Dim VAR_IDX_K As Integer
         Dim varIdxRow As Integer
         Dim STR_INTERVAL As String
-        Dim STR_DAY_WORK As DateTime
+        Dim ROW_TIME As DateTime
         Dim STR_WORK2 As String
         Dim STR_WORK3 As String
         Dim STR_DATA_DATE() As DateTime
 
         Dim DAY_COUNT As Integer
-        Dim DAY_MIN() As String
+        Dim KIJUN_TEMP() As String
         Dim DAY_DATA() As String
         Dim DAY_START As DateTime
         Dim DAY_STOP As DateTime
@@ -29,7 +29,7 @@ Partial Public Class frmSettingDetail
         Dim ARR_DELTA_PRESS_DATE() As DateTime
 
         Dim PRESS_CALC_DATA() As String
-        Dim PRESS_CALC_DATE() As String
+        Dim PRESS_CALC_TEMP() As String
         Dim KIJUN_ATU_DATA() As String
 
         Dim DELTA_AIR() As String
@@ -60,7 +60,7 @@ Partial Public Class frmSettingDetail
             CORRECTION_ARRAY_PATH = Application.CommonAppDataPath & "\基準大気圧.csv"
 
             '基準大気圧.csvに基準大気圧情報があるかないか？
-            If System.IO.File.Exists(Application.CommonAppDataPath & "\基準大気圧.csv") = False Then
+            If System.IO.File.Exists(CORRECTION_ARRAY_PATH) = False Then
 
                 Return "KIJUN_ERR"
 
@@ -114,13 +114,13 @@ Partial Public Class frmSettingDetail
             DAY_COUNT = (Trim(CORRECTION_ARRAY(11)(1)))
 
             '測定データ数分の配列を設定
-            ReDim DAY_MIN(DAY_COUNT - 1)
+            ReDim KIJUN_TEMP(DAY_COUNT - 1)
             ReDim DAY_DATA(DAY_COUNT - 1)
             ReDim STR_DATA_DATE(DAY_COUNT - 1)
             ' These arrays are indexed by row in the output loop, so datasu must not exceed
             ' R_MES_CT.
             ReDim PRESS_CALC_DATA(CInt(R_MES_CT) - 1)
-            ReDim PRESS_CALC_DATE(CInt(R_MES_CT) - 1)
+            ReDim PRESS_CALC_TEMP(CInt(R_MES_CT) - 1)
             ReDim ARR_DELTA_PRESS_DATE(CInt(R_MES_CT) - 1)
             ReDim DELTA_AIR(CInt(R_MES_CT) - 1)
             ReDim KIJUN_ATU_DATA(CInt(R_MES_CT) - 1)
@@ -136,7 +136,7 @@ Partial Public Class frmSettingDetail
                 End If
 
                 PRESS_CALC_DATA(varIdxI) = KPA_DATA(varIdxI)
-                PRESS_CALC_DATE(varIdxI) = TEMP_DATA(varIdxI)
+                PRESS_CALC_TEMP(varIdxI) = TEMP_DATA(varIdxI)
 
             Next
 
@@ -146,7 +146,7 @@ Partial Public Class frmSettingDetail
 
                 STR_DATA_DATE(varIdxI) = (CORRECTION_ARRAY(15 + varIdxI)(1) & " " & CORRECTION_ARRAY(15 + varIdxI)(2))
                 DAY_DATA(varIdxI) = CORRECTION_ARRAY(15 + varIdxI)(4)
-                DAY_MIN(varIdxI) = CORRECTION_ARRAY(15 + varIdxI)(3)
+                KIJUN_TEMP(varIdxI) = CORRECTION_ARRAY(15 + varIdxI)(3)
 
             Next
 
@@ -319,13 +319,13 @@ Partial Public Class frmSettingDetail
             Else
                 'データ数分ループ
 
-                STR_DAY_WORK = R_MES_START_DATE & " " & R_MES_START_TIME
+                ROW_TIME = R_MES_START_DATE & " " & R_MES_START_TIME
 
                 For varIdxRow = 0 To datasu - 1
 
                     ' Date and time parts are not zero-padded, so 9:05:03 is written as 9:5:3.
-                    STR_WORK1 = STR_DAY_WORK.Year & "/" & STR_DAY_WORK.Month & "/" & STR_DAY_WORK.Day
-                    STR_WORK2 = STR_DAY_WORK.Hour & ":" & STR_DAY_WORK.Minute & ":" & STR_DAY_WORK.Second
+                    STR_WORK1 = ROW_TIME.Year & "/" & ROW_TIME.Month & "/" & ROW_TIME.Day
+                    STR_WORK2 = ROW_TIME.Hour & ":" & ROW_TIME.Minute & ":" & ROW_TIME.Second
 
                     ' With all 13 header lines, the "," line and the column titles before it, row
                     ' 16 is the first data row; varIdxJ follows the lines actually written. Example:
@@ -336,7 +336,7 @@ Partial Public Class frmSettingDetail
 
                     ' Row times are rebuilt from the start time plus the interval, not read from
                     ' the logger.
-                    STR_DAY_WORK = STR_DAY_WORK.AddSeconds(CInt(R_INTERVAL))
+                    ROW_TIME = ROW_TIME.AddSeconds(CInt(R_INTERVAL))
 
                 Next
 
@@ -432,18 +432,18 @@ Partial Public Class frmSettingDetail
             Else
                 'データ数分ループ
 
-                STR_DAY_WORK = R_MES_START_DATE & " " & R_MES_START_TIME
+                ROW_TIME = R_MES_START_DATE & " " & R_MES_START_TIME
 
                 For varIdxRow = 0 To datasu - 1
 
-                    STR_WORK1 = STR_DAY_WORK.Year & "/" & STR_DAY_WORK.Month & "/" & STR_DAY_WORK.Day
-                    STR_WORK2 = STR_DAY_WORK.Hour & ":" & STR_DAY_WORK.Minute & ":" & STR_DAY_WORK.Second
+                    STR_WORK1 = ROW_TIME.Year & "/" & ROW_TIME.Month & "/" & ROW_TIME.Day
+                    STR_WORK2 = ROW_TIME.Hour & ":" & ROW_TIME.Minute & ":" & ROW_TIME.Second
 
                     STR_ROW_DATA = Trim(Str(varIdxRow + 1)) & "," & STR_WORK1 & "," & STR_WORK2 & "," & TEMP_DATA(varIdxRow) & "," & KPA_DATA(varIdxRow) & "," & "101.325" & ",=(E" & varIdxRow + varIdxJ & "-F" & varIdxRow + varIdxJ & ")*0.10197"
 
                     PrintLine(1, STR_ROW_DATA)
 
-                    STR_DAY_WORK = STR_DAY_WORK.AddSeconds(CInt(R_INTERVAL))
+                    ROW_TIME = ROW_TIME.AddSeconds(CInt(R_INTERVAL))
 
                     frmMain.FM_SDIG.pgbSave.Value = frmMain.FM_SDIG.pgbSave.Value + 1
 

@@ -412,7 +412,7 @@ Partial Public Class frmSettingDetail
 
     End Sub
 
-    Function fncVrefW(ByVal a As String) As String
+    Function fncVrefW(ByVal vrefText As String) As String
 
         Dim dat As String
         Dim str As String
@@ -422,7 +422,7 @@ Partial Public Class frmSettingDetail
         Dim reqRet As String
 
         ' Scaled by 1000 before sending, so 2.5 goes out as 2500 = 09C4 (DAT1 09, DAT2 C4).
-        dat = Trim(a) * 1000
+        dat = Trim(vrefText) * 1000
 
         str = Hex(CInt(dat))
         If Len(str) = 4 Then
@@ -450,15 +450,13 @@ Partial Public Class frmSettingDetail
 
         ''G性能設定データ比較
         Dim strW As String
-        Dim daW As String
         strW = REC_232C_DATA
 
         strW = Mid(strW, 1, 4)
-        daW = cHex
 
         ' VREF changes only when the read-back matches. The zero and span conversions use it.
-        If strW = daW Then
-            VREF = a
+        If strW = cHex Then
+            VREF = vrefText
             Return "OK"
         Else
             Return "COMP_ERR"
@@ -539,9 +537,7 @@ Partial Public Class frmSettingDetail
         btnSoftReset.Enabled = True
     End Sub
     Private Function fncSoftResetW()
-        Dim reqRet As String
-        reqRet = fncCmdSend(HEX_STX, HEX_SOFT_RESET_W, "00", "00", "00", REC_DATA_BYTE)
-        Return reqRet
+        Return fncCmdSend(HEX_STX, HEX_SOFT_RESET_W, "00", "00", "00", REC_DATA_BYTE)
 
     End Function
 
@@ -569,17 +565,17 @@ Partial Public Class frmSettingDetail
         lblWaterLevelOkNg.Text = chk
         btnWaterLevelW.Enabled = True
     End Sub
-    Function fncWaterLevelW(ByVal a As String) As String
+    Function fncWaterLevelW(ByVal level As String) As String
         ' Len returns a number, which is compared with "1" after conversion. A single-digit level
         ' is padded to two characters.
-        If Len(a) = "1" Then
-            a = "0" & a
+        If Len(level) = "1" Then
+            level = "0" & level
         End If
 
         Dim reqRet As String
         ' The list value goes out as DAT1 unchanged, without Hex conversion, so level 10 is sent
         ' as the text 10 and 50 as 50.
-        reqRet = fncCmdSend(HEX_STX, HEX_WATER_LV_W, a, "00", "00", REC_DATA_BYTE)
+        reqRet = fncCmdSend(HEX_STX, HEX_WATER_LV_W, level, "00", "00", REC_DATA_BYTE)
         If reqRet <> "OK" Then Return reqRet
 
         Dim reqRech As String
@@ -587,14 +583,12 @@ Partial Public Class frmSettingDetail
         If reqRech <> "OK" Then Return reqRech
 
         Dim str As String
-        Dim str1 As String
         str = REC_232C_DATA
         ' Only the first two characters of the reply are compared with the padded level.
         str = Mid(str, 1, 2)
-        str1 = a
 
-        If str = str1 Then
-            W_WATER_LEVEL = a
+        If str = level Then
+            W_WATER_LEVEL = level
             Return "OK"
         Else
             Return "COMP_ERR_fncVerW " & System.Reflection.MethodBase.GetCurrentMethod().Name
@@ -705,13 +699,13 @@ Partial Public Class frmSettingDetail
         btnZeroNW.Enabled = True
 
     End Sub
-    Function fncZeroNW(ByVal a As String)
+    Function fncZeroNW(ByVal volt As String)
 
-        Dim b As String
+        Dim hexCount As String
         ' Scales the entered value to a 16-bit count whose full scale 65535 equals VREF. Example:
         ' VREF 2.5 and entry 0.5 give 0.5*65535/2.5 = 13107 = 3333 hex. Hex rounds a fractional
         ' result to a whole number first.
-        b = Hex(a / (VREF / 65535))
+        hexCount = Hex(volt / (VREF / 65535))
 
         Dim cHex0 As String
         Dim cHex1 As String
@@ -720,17 +714,17 @@ Partial Public Class frmSettingDetail
 
         ' Here cHex1 holds the high byte and cHex0 the low byte. This is the reverse of the naming
         ' in fncScaleHW and fncVrefW.
-        If Len(b) = 4 Then
-            cHex0 = b.Substring(2, 2)
-            cHex1 = b.Substring(0, 2)
-        ElseIf Len(b) = 3 Then
-            cHex0 = b.Substring(1, 2)
-            cHex1 = "0" & b.Substring(0, 1)
-        ElseIf Len(b) = 2 Then
-            cHex0 = b.Substring(0, 2)
+        If Len(hexCount) = 4 Then
+            cHex0 = hexCount.Substring(2, 2)
+            cHex1 = hexCount.Substring(0, 2)
+        ElseIf Len(hexCount) = 3 Then
+            cHex0 = hexCount.Substring(1, 2)
+            cHex1 = "0" & hexCount.Substring(0, 1)
+        ElseIf Len(hexCount) = 2 Then
+            cHex0 = hexCount.Substring(0, 2)
             cHex1 = "00"
-        ElseIf Len(b) = 1 Then
-            cHex0 = "0" & b.Substring(0, 1)
+        ElseIf Len(hexCount) = 1 Then
+            cHex0 = "0" & hexCount.Substring(0, 1)
             cHex1 = "00"
 
         End If
@@ -743,14 +737,14 @@ Partial Public Class frmSettingDetail
         reqRech = fncCmdSend(HEX_STX, HEX_ZERO_R, "00", "00", "00", REC_DATA_BYTE)
         If reqRech <> "OK" Then Return reqRech
 
-        Dim serW As String
+        Dim readBack As String
 
-        serW = REC_232C_DATA
+        readBack = REC_232C_DATA
 
-        serW = Mid(serW, 1, 4)
+        readBack = Mid(readBack, 1, 4)
         ' The read-back must echo the same four hex characters. Only then is the reply converted
         ' and kept in W_ZERO_AD.
-        If cHex1 & cHex0 = serW Then
+        If cHex1 & cHex0 = readBack Then
             W_ZERO_AD = fncStr16bitToDbl(REC_232C_DATA)
             Return "OK"
         Else
@@ -790,28 +784,28 @@ Partial Public Class frmSettingDetail
 
 
     End Sub
-    Function fncSpanNW(ByVal a As String)
+    Function fncSpanNW(ByVal volt As String)
 
-        Dim b As String
+        Dim hexCount As String
         ' Same 16-bit conversion and byte order as fncZeroNW.
-        b = Hex(a / (VREF / 65535))
+        hexCount = Hex(volt / (VREF / 65535))
 
         Dim cHex0 As String
         Dim cHex1 As String
 
         Dim reqRet As String
 
-        If Len(b) = 4 Then
-            cHex0 = b.Substring(2, 2)
-            cHex1 = b.Substring(0, 2)
-        ElseIf Len(b) = 3 Then
-            cHex0 = b.Substring(1, 2)
-            cHex1 = "0" & b.Substring(0, 1)
-        ElseIf Len(b) = 2 Then
-            cHex0 = b.Substring(0, 2)
+        If Len(hexCount) = 4 Then
+            cHex0 = hexCount.Substring(2, 2)
+            cHex1 = hexCount.Substring(0, 2)
+        ElseIf Len(hexCount) = 3 Then
+            cHex0 = hexCount.Substring(1, 2)
+            cHex1 = "0" & hexCount.Substring(0, 1)
+        ElseIf Len(hexCount) = 2 Then
+            cHex0 = hexCount.Substring(0, 2)
             cHex1 = "00"
-        ElseIf Len(b) = 1 Then
-            cHex0 = "0" & b.Substring(0, 1)
+        ElseIf Len(hexCount) = 1 Then
+            cHex0 = "0" & hexCount.Substring(0, 1)
             cHex1 = "00"
 
         End If
@@ -823,12 +817,12 @@ Partial Public Class frmSettingDetail
         reqRech = fncCmdSend(HEX_STX, HEX_SPAN_R, "00", "00", "00", REC_DATA_BYTE)
         If reqRech <> "OK" Then Return reqRech
 
-        Dim serW As String
+        Dim readBack As String
 
-        serW = REC_232C_DATA
+        readBack = REC_232C_DATA
 
-        serW = Mid(serW, 1, 4)
-        If cHex1 & cHex0 = serW Then
+        readBack = Mid(readBack, 1, 4)
+        If cHex1 & cHex0 = readBack Then
             W_SPAN_AD = fncStr16bitToDbl(REC_232C_DATA)
             Return "OK"
         Else
@@ -937,14 +931,14 @@ Partial Public Class frmSettingDetail
     Private Sub btnTiten1_20_CtW_Click(sender As Object, e As EventArgs) Handles btnTiten1_20_CtW.Click
 
         Dim chk As String
-        Dim text As String
+        Dim cHex As String
         btnTiten1_20_CtW.Enabled = False
 
         '地点情報1の文字数書込み、読込みで確認
         chk = fncWriteBeforeChk()
         If chk = "OK" Then
-            text = Hex(CInt(Trim(txtTiten1_20_CtW.Text))).PadLeft(2, "0"c)
-            chk = fncCmdSend(HEX_STX, HEX_TITEN1_20_CT_W, text, "00", "00", REC_DATA_BYTE)
+            cHex = Hex(CInt(Trim(txtTiten1_20_CtW.Text))).PadLeft(2, "0"c)
+            chk = fncCmdSend(HEX_STX, HEX_TITEN1_20_CT_W, cHex, "00", "00", REC_DATA_BYTE)
             If chk = "OK" Then chk = fncTiten1_Now_CT_20R()
             If chk = "OK" Then
                 If CInt(R_TITEN1_CT_20) = CInt(Trim(txtTiten1_20_CtW.Text)) Then

@@ -452,15 +452,13 @@ Partial Public Class frmSettingDetail
     ''   
     Public Function fncTiten2W(ByVal value As Integer) As String
         Dim res As String    ' 応答
-        Dim sss As String  ' 書き込む用
-        Dim value2 As String
+        Dim code As String  ' 書き込む用
 
         ' Gives two digits only for indices 0 to 9; for example, index 2 sends "02". The header
         ' above lists the codes 00 to 03.
-        value2 = "0" & value '数値を二桁の文字列に変換
-        sss = value2
+        code = "0" & value '数値を二桁の文字列に変換
 
-        res = fncCmdSend(HEX_STX, HEX_TITEN2_W, sss, "00", "00", REC_DATA_BYTE)
+        res = fncCmdSend(HEX_STX, HEX_TITEN2_W, code, "00", "00", REC_DATA_BYTE)
         If res <> "OK" Then
             Return res
         End If
@@ -471,8 +469,8 @@ Partial Public Class frmSettingDetail
         End If
         res = REC_232C_DATA
         res = Mid(res, 1, 2)
-        If sss = res Then
-            W_TITEN2 = sss
+        If code = res Then
+            W_TITEN2 = code
             Return "OK"
         End If
         Return "COMP_ERR"
@@ -494,7 +492,6 @@ Partial Public Class frmSettingDetail
     '''
     Public Function CmdSendAllMesData(data0 As String, data1 As String, data2 As String, data3 As String, data4 As String, kaisu_a As Integer) As String
 
-        Dim res As String
         Dim kekka As String
         Dim data(5) As String
         Dim send_data(5) As Byte
@@ -523,10 +520,9 @@ Partial Public Class frmSettingDetail
             srlSenser.DtrEnable = True
 
             ' 2000 ms is allowed between records, not for the whole transfer.
-            res = RS232RecAllMesData(2000, kaisu_a)
+            kekka = RS232RecAllMesData(2000, kaisu_a)
 
             srlSenser.DtrEnable = False
-            kekka = res
         Catch ex As Exception
             ' Any exception here is reported as SERIAL_EXCEPTION. That includes exceptions raised
             ' while storing records or updating the progress bar.
@@ -718,17 +714,17 @@ Partial Public Class frmSettingDetail
     ''   
     Function fncKpaConvert(ByVal dat_v As String) As String
 
-        Dim R_ADspan As Double
+        Dim adSpan As Double
         Dim scale_kisuu As Integer
         Dim dat_kpa As Double
 
-        R_ADspan = R_SPAN_AD - R_ZERO_AD
+        adSpan = R_SPAN_AD - R_ZERO_AD
         ' CInt rounds the scale limits to whole numbers before the difference is taken.
         scale_kisuu = CInt(R_SCALE_H) - CInt(R_SCALE_L)
         ' Linear map from voltage to scale: R_ZERO_AD gives R_SCALE_L and R_SPAN_AD gives
         ' R_SCALE_H. For example, zero 0.5, span 4.5, scale 0 to 1000 and dat_v 2.5 give 1000 ×
         ' 2.0 / 4.0 + 0 = 500. R_SPAN_AD must differ from R_ZERO_AD.
-        dat_kpa = (scale_kisuu * (dat_v - R_ZERO_AD) / R_ADspan) + CInt(R_SCALE_L)
+        dat_kpa = (scale_kisuu * (dat_v - R_ZERO_AD) / adSpan) + CInt(R_SCALE_L)
         Return dat_kpa
 
     End Function

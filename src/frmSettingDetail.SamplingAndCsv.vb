@@ -163,14 +163,12 @@ Partial Public Class frmSettingDetail
     '現在温度取得
     Public Function fncNowTemp() As String
         Dim msg As String
-        Dim rec_data As String
         msg = fncCmdSend(HEX_STX, HEX_NOW_TEMP_R, "00", "00", "00", REC_DATA_BYTE)
         If msg <> "OK" Then
             Return msg
         End If
         'STRconv
-        rec_data = REC_232C_DATA.Substring(0, 4)
-        R_NOW_TEMP = fncTempConvert(rec_data)
+        R_NOW_TEMP = fncTempConvert(REC_232C_DATA.Substring(0, 4))
         Return "OK"
 
     End Function
@@ -229,16 +227,16 @@ Partial Public Class frmSettingDetail
             If tgtstr.IndexOf(kin1) = 0 Then
                 tgtstr = kin2 + tgtstr.Substring(1, tgtstr.Length - 1)
             ElseIf tgtstr.IndexOf(kin1) <> -1 Then
-                Dim bufstr1 As String = tgtstr.Substring(0, tgtstr.IndexOf(kin1))
-                Dim bufstr2 As Integer = tgtstr.Length - 1
-                If bufstr2 = tgtstr.IndexOf(kin1) Then
-                    tgtstr = bufstr1 + kin2
+                Dim head As String = tgtstr.Substring(0, tgtstr.IndexOf(kin1))
+                Dim lastIndex As Integer = tgtstr.Length - 1
+                If lastIndex = tgtstr.IndexOf(kin1) Then
+                    tgtstr = head + kin2
                 Else
                     ' The count is held in a String and converted back to Integer by Option Strict
                     ' Off. Example: "ab/cd" has length 5 and index 2, so 2 characters "cd" follow.
-                    Dim bufstr3 As String = tgtstr.Length - tgtstr.IndexOf(kin1) - 1
-                    Dim bufstr4 As String = tgtstr.Substring(tgtstr.IndexOf(kin1) + 1, bufstr3)
-                    tgtstr = bufstr1 + kin2 + bufstr4
+                    Dim tailLength As String = tgtstr.Length - tgtstr.IndexOf(kin1) - 1
+                    Dim tail As String = tgtstr.Substring(tgtstr.IndexOf(kin1) + 1, tailLength)
+                    tgtstr = head + kin2 + tail
                 End If
             Else
                 Exit While
@@ -248,7 +246,7 @@ Partial Public Class frmSettingDetail
 
     End Function
 
-    Public Function fncSaveCsv(ByVal a As Boolean) As String
+    Public Function fncSaveCsv(ByVal readBefore As Boolean) As String
 
         Dim tmp_data, tiden1_data As String
         Dim j As Long
@@ -262,18 +260,18 @@ Partial Public Class frmSettingDetail
         If tmp <> "OK" Then Return tmp
 
         'もし0個目だったら１個目を読む
-        If a = False Then
+        If readBefore = False Then
 
 
-            ' a=False reads memory 01 when the device reports "000000" and 02 when it reports
-            ' "010000". A forced save (a=True) reverses this. Any other value keeps the previous
+            ' readBefore=False reads memory 01 when the device reports "000000" and 02 when it reports
+            ' "010000". A forced save (readBefore=True) reverses this. Any other value keeps the previous
             ' R_NOW_MEMORY_CMD.
             If R_NOW_MEMORY = "000000" Then
                 R_NOW_MEMORY_CMD = "01"
             ElseIf R_NOW_MEMORY = "010000" Then
                 R_NOW_MEMORY_CMD = "02"
             End If
-        ElseIf a = True Then
+        ElseIf readBefore = True Then
 
             '強制保存はもし読んだのが二個目なら一個目を読む
             If R_NOW_MEMORY = "000000" Then
@@ -412,10 +410,10 @@ Partial Public Class frmSettingDetail
 
         Dim BUF_DATE1, BUF_DATE2 As Date
         Dim BUF_DATE3, BUF_DATE4, BUF_DATE_CSV As String
-        Dim titen2_data As String
+        Dim titen1_data As String
         Dim sMoji As Char()
 
-        Dim DATE_SIZE As Size
+        Dim SCREEN_SIZE As Size
 
         ' The range looks like "yyyy／MM／dd HH：mm～yyyy／MM／dd HH：mm". Full-width slash and colon are
         ' used because "/" and ":" cannot appear in the file name built below.
@@ -434,17 +432,17 @@ Partial Public Class frmSettingDetail
         sMoji = System.IO.Path.GetInvalidFileNameChars()
         '禁則チェック
         If R_TITEN1_20.Trim().IndexOfAny(sMoji) < 0 Then
-            titen2_data = R_TITEN1_20
+            titen1_data = R_TITEN1_20
         Else
-            titen2_data = fncKinsoku2Byte(R_TITEN1_20, "\", "￥")
-            titen2_data = fncKinsoku2Byte(titen2_data, "/", "／")
-            titen2_data = fncKinsoku2Byte(titen2_data, ":", "：")
-            titen2_data = fncKinsoku2Byte(titen2_data, "*", "＊")
-            titen2_data = fncKinsoku2Byte(titen2_data, "?", "？")
-            titen2_data = fncKinsoku2Byte(titen2_data, """", Chr(33127))
-            titen2_data = fncKinsoku2Byte(titen2_data, "<", "＜")
-            titen2_data = fncKinsoku2Byte(titen2_data, ">", "＞")
-            titen2_data = fncKinsoku2Byte(titen2_data, "|", "｜")
+            titen1_data = fncKinsoku2Byte(R_TITEN1_20, "\", "￥")
+            titen1_data = fncKinsoku2Byte(titen1_data, "/", "／")
+            titen1_data = fncKinsoku2Byte(titen1_data, ":", "：")
+            titen1_data = fncKinsoku2Byte(titen1_data, "*", "＊")
+            titen1_data = fncKinsoku2Byte(titen1_data, "?", "？")
+            titen1_data = fncKinsoku2Byte(titen1_data, """", Chr(33127))
+            titen1_data = fncKinsoku2Byte(titen1_data, "<", "＜")
+            titen1_data = fncKinsoku2Byte(titen1_data, ">", "＞")
+            titen1_data = fncKinsoku2Byte(titen1_data, "|", "｜")
 
         End If
 
@@ -453,7 +451,7 @@ Partial Public Class frmSettingDetail
             If frmMain.RETRY_FLAG = True Then
                 ' The fields are joined with "┃". CSV_PATH is rebuilt only on retry; otherwise the
                 ' earlier path is reused.
-                CSV_PATH = R_SERIAL_NO & "┃" & R_WATER_LEVEL & "mH2O┃" & titen2_data & "┃" & BUF_DATE_CSV
+                CSV_PATH = R_SERIAL_NO & "┃" & R_WATER_LEVEL & "mH2O┃" & titen1_data & "┃" & BUF_DATE_CSV
 
                 If fncDataSaveShow() = False Then
                     Return "fncDataSaveShow"
@@ -482,10 +480,10 @@ Partial Public Class frmSettingDetail
         frmMain.FM_SDIG.Enabled = False
 
         'ディスプレイの解像度を得る
-        DATE_SIZE = Screen.PrimaryScreen.Bounds.Size
+        SCREEN_SIZE = Screen.PrimaryScreen.Bounds.Size
         'フォームを画面中央に表示
-        frmMain.FM_SDIG.Location = New Point((DATE_SIZE.Width - Me.Width) \ 2, _
-                                              (DATE_SIZE.Height - Me.Height) \ 2)
+        frmMain.FM_SDIG.Location = New Point((SCREEN_SIZE.Width - Me.Width) \ 2, _
+                                              (SCREEN_SIZE.Height - Me.Height) \ 2)
 
 
 
@@ -522,7 +520,7 @@ Partial Public Class frmSettingDetail
 
 
         Dim i As Integer
-        Dim csvdbl As String
+        Dim csvLine As String
         Dim dateP As Date
         Dim datestr As String, timeStr As String
         Dim BUFF_INTER As String
@@ -598,8 +596,8 @@ Partial Public Class frmSettingDetail
             timeStr = dateP.Hour & ":" & dateP.Minute & ":" & dateP.Second
 
             ' Str puts a leading space before positive numbers; Trim removes it.
-            csvdbl = Trim(Str(i + 1)) & "," & datestr & "," & timeStr & "," & TEMP_DATA(i) & "," & KPA_DATA(i)
-            PrintLine(1, csvdbl)
+            csvLine = Trim(Str(i + 1)) & "," & datestr & "," & timeStr & "," & TEMP_DATA(i) & "," & KPA_DATA(i)
+            PrintLine(1, csvLine)
             dateP = dateP.AddSeconds(CInt(R_INTERVAL))
 
         Next
@@ -613,7 +611,7 @@ Partial Public Class frmSettingDetail
         Dim kijunPath As String = Application.CommonAppDataPath & "\基準大気圧.csv"
 
         ' This checks only that the reference file exists, not its contents.
-        If Not System.IO.File.Exists(Application.CommonAppDataPath & "\基準大気圧.csv") Then
+        If Not System.IO.File.Exists(kijunPath) Then
             Return "NG"
         End If
 

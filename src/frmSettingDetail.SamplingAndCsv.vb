@@ -263,9 +263,9 @@ Partial Public Class frmSettingDetail
         If readBefore = False Then
 
 
-            ' readBefore=False reads memory 01 when the device reports "000000" and 02 when it reports
-            ' "010000". A forced save (readBefore=True) reverses this. Any other value keeps the previous
-            ' R_NOW_MEMORY_CMD.
+            ' readBefore=False reads memory 01 when the device reports "000000" and 02 when it
+            ' reports "010000". A forced save (readBefore=True) reverses this. Any other value keeps
+            ' the previous R_NOW_MEMORY_CMD.
             If R_NOW_MEMORY = "000000" Then
                 R_NOW_MEMORY_CMD = "01"
             ElseIf R_NOW_MEMORY = "010000" Then

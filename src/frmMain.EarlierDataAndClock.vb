@@ -206,12 +206,12 @@ Partial Public Class frmMain
     ''' <summary>センサの時計設定</summary>
     Private Sub timAdjustRtc_Tick(sender As Object, e As EventArgs) Handles timAdjustRtc.Tick
         Dim NowDateTime As DateTime
-        Dim iYear As String
-        Dim iMonth As String
-        Dim iDay As String
-        Dim iHour As String
-        Dim iMinute As String
-        Dim iSecond As String
+        Dim sYear As String
+        Dim sMonth As String
+        Dim sDay As String
+        Dim sHour As String
+        Dim sMinute As String
+        Dim sSecond As String
         Dim rtn As String = ""
         Dim rtnDia As DialogResult
         INT_RETRY_CT += 1
@@ -261,22 +261,22 @@ Partial Public Class frmMain
                 NowDateTime = Now                           '現在時刻取得
                 ' Each Integer becomes its decimal string here. The year is four digits, so
                 ' Substring(2, 2) passes only its last two digits.
-                iYear = NowDateTime.Year                    '西暦年格納
-                iMonth = NowDateTime.Month                  '月取得
-                iDay = NowDateTime.Day                      '日取得
-                iHour = NowDateTime.Hour                    '時取得
-                iMinute = NowDateTime.Minute                '分取得
-                iSecond = NowDateTime.Second                '秒取得
+                sYear = NowDateTime.Year                    '西暦年格納
+                sMonth = NowDateTime.Month                  '月取得
+                sDay = NowDateTime.Day                      '日取得
+                sHour = NowDateTime.Hour                    '時取得
+                sMinute = NowDateTime.Minute                '分取得
+                sSecond = NowDateTime.Second                '秒取得
                 ' Every field is padded to exactly two characters, so month 3 becomes "03" and
                 ' second 7 becomes "07".
-                If Len(iMonth) = 1 Then iMonth = "0" & iMonth   'イチケタなら０を足す
-                If Len(iDay) = 1 Then iDay = "0" & iDay     'イチケタなら０を足す
-                If Len(iHour) = 1 Then iHour = "0" & iHour  'イチケタなら０を足す
-                If Len(iMinute) = 1 Then iMinute = "0" & iMinute    'イチケタなら０を足す
-                If Len(iSecond) = 1 Then iSecond = "0" & iSecond    'イチケタなら０を足す
+                If Len(sMonth) = 1 Then sMonth = "0" & sMonth   'イチケタなら０を足す
+                If Len(sDay) = 1 Then sDay = "0" & sDay     'イチケタなら０を足す
+                If Len(sHour) = 1 Then sHour = "0" & sHour  'イチケタなら０を足す
+                If Len(sMinute) = 1 Then sMinute = "0" & sMinute    'イチケタなら０を足す
+                If Len(sSecond) = 1 Then sSecond = "0" & sSecond    'イチケタなら０を足す
                 '
                 ''時刻設定モード
-                rtn = FM_SD.fncNowTimeW(iYear.Substring(2, 2), iMonth, iDay, iHour, iMinute, iSecond) '現在時刻書き込み
+                rtn = FM_SD.fncNowTimeW(sYear.Substring(2, 2), sMonth, sDay, sHour, sMinute, sSecond) '現在時刻書き込み
                 If rtn <> "OK" Then
                     MessageBox.Show("エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If

@@ -13,9 +13,7 @@ Partial Public Class frmMain
     ''' and restarts polling.
     ''' </summary>
     Private Sub frmMain_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim END_QUESTION_RESULT As DialogResult
-        END_QUESTION_RESULT = MessageBox.Show("RALVONIA-PG-" & SOFT_VER & "を終了しますか？", "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
-        If END_QUESTION_RESULT = System.Windows.Forms.DialogResult.Yes Then
+        If MessageBox.Show("RALVONIA-PG-" & SOFT_VER & "を終了しますか？", "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
             STATE_TEXT = "終了処理中"
             timSaveTimeState.Enabled = False
             CONNECT_FLAG = False

@@ -159,9 +159,9 @@ Partial Public Class frmMain
                     End If
                     Dim strTiten1_20 As String = ""
                     Dim wkCt As String
-                    ' Firmware above 11 stores site 1 in numbered chunks; each chunk number is
-                    ' sent as two digits, so 1 becomes "01" and 12 stays "12", and the chunks are
-                    ' joined in order.
+                    ' Firmware above 11 stores site 1 as numbered characters; each position is
+                    ' sent as two digits, so 1 becomes "01" and 12 stays "12", and the characters
+                    ' are joined in order.
                     For ct As Long = 1 To FM_SD.R_TITEN1_CT_20
                         If ct < 10 Then
                             wkCt = "0" & ct

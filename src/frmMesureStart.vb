@@ -380,9 +380,9 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
         timBtnOk.Enabled = False
 
-        Dim FMcnt As Integer
+        Dim TRY_CT As Integer
 
-        FMcnt = 1
+        TRY_CT = 1
 
 
         '地点1のテキストボックスエラーチェック
@@ -444,7 +444,7 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
         ' The clock display stops only once the input is accepted; a refused input keeps it going.
         timNowTime.Enabled = False
 
-        ' Each device step below is tried at most three times. When a failure finds FMcnt at 3,
+        ' Each device step below is tried at most three times. When a failure finds TRY_CT at 3,
         ' subBtnOkErr restores the form and shows the communication error, and the handler
         ' returns.
         For i = 1 To 3
@@ -455,12 +455,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
                 Exit For
             End If
 
-            If FMcnt = 3 Then
+            If TRY_CT = 3 Then
                 subBtnOkErr()
 
                 Exit Sub
             End If
-            FMcnt = FMcnt + 1
+            TRY_CT = TRY_CT + 1
 
         Next
 
@@ -476,12 +476,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
                 Exit For
             End If
 
-            If FMcnt = 3 Then
+            If TRY_CT = 3 Then
                 subBtnOkErr()
 
                 Exit Sub
             End If
-            FMcnt = FMcnt + 1
+            TRY_CT = TRY_CT + 1
 
         Next
 
@@ -598,12 +598,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
                         Exit For
                     End If
 
-                    If FMcnt = 3 Then
+                    If TRY_CT = 3 Then
                         subBtnOkErr()
 
                         Exit Sub
                     End If
-                    FMcnt = FMcnt + 1
+                    TRY_CT = TRY_CT + 1
 
                 Next
 
@@ -616,12 +616,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                     End If
 
-                    If FMcnt = 3 Then
+                    If TRY_CT = 3 Then
                         subBtnOkErr()
 
                         Exit Sub
                     End If
-                    FMcnt = FMcnt + 1
+                    TRY_CT = TRY_CT + 1
 
                 Next
             End If
@@ -681,12 +681,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
                         Exit For
                     End If
 
-                    If FMcnt = 3 Then
+                    If TRY_CT = 3 Then
                         subBtnOkErr()
 
                         Exit Sub
                     End If
-                    FMcnt = FMcnt + 1
+                    TRY_CT = TRY_CT + 1
 
                 Next
 
@@ -700,12 +700,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                     End If
 
-                    If FMcnt = 3 Then
+                    If TRY_CT = 3 Then
                         subBtnOkErr()
 
                         Exit Sub
                     End If
-                    FMcnt = FMcnt + 1
+                    TRY_CT = TRY_CT + 1
 
                 Next
             End If
@@ -724,12 +724,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 End If
 
-                If FMcnt = 3 Then
+                If TRY_CT = 3 Then
                     subBtnOkErr()
 
                     Exit Sub
                 End If
-                FMcnt = FMcnt + 1
+                TRY_CT = TRY_CT + 1
 
             Next
 
@@ -746,12 +746,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 End If
 
-                If FMcnt = 3 Then
+                If TRY_CT = 3 Then
                     subBtnOkErr()
 
                     Exit Sub
                 End If
-                FMcnt = FMcnt + 1
+                TRY_CT = TRY_CT + 1
 
             Next
 
@@ -764,12 +764,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 End If
 
-                If FMcnt = 3 Then
+                If TRY_CT = 3 Then
                     subBtnOkErr()
 
                     Exit Sub
                 End If
-                FMcnt = FMcnt + 1
+                TRY_CT = TRY_CT + 1
 
             Next
 
@@ -804,12 +804,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 End If
 
-                If FMcnt = 3 Then
+                If TRY_CT = 3 Then
                     subBtnOkErr()
 
                     Exit Sub
                 End If
-                FMcnt = FMcnt + 1
+                TRY_CT = TRY_CT + 1
 
             Next
 
@@ -822,12 +822,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 End If
 
-                If FMcnt = 3 Then
+                If TRY_CT = 3 Then
                     subBtnOkErr()
 
                     Exit Sub
                 End If
-                FMcnt = FMcnt + 1
+                TRY_CT = TRY_CT + 1
 
             Next
 
@@ -840,12 +840,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 End If
 
-                If FMcnt = 3 Then
+                If TRY_CT = 3 Then
                     subBtnOkErr()
 
                     Exit Sub
                 End If
-                FMcnt = FMcnt + 1
+                TRY_CT = TRY_CT + 1
 
             Next
         End If
@@ -862,12 +862,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 End If
 
-                If FMcnt = 3 Then
+                If TRY_CT = 3 Then
                     subBtnOkErr()
 
                     Exit Sub
                 End If
-                FMcnt = FMcnt + 1
+                TRY_CT = TRY_CT + 1
 
             Next
 
@@ -883,12 +883,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
                 End If
 
-                If FMcnt = 3 Then
+                If TRY_CT = 3 Then
                     subBtnOkErr()
 
                     Exit Sub
                 End If
-                FMcnt = FMcnt + 1
+                TRY_CT = TRY_CT + 1
 
             Next
         End If
@@ -904,12 +904,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
             End If
 
-            If FMcnt = 3 Then
+            If TRY_CT = 3 Then
                 subBtnOkErr()
 
                 Exit Sub
             End If
-            FMcnt = FMcnt + 1
+            TRY_CT = TRY_CT + 1
 
         Next
 
@@ -969,12 +969,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
             End If
 
-            If FMcnt = 3 Then
+            If TRY_CT = 3 Then
                 subBtnOkErr()
 
                 Exit Sub
             End If
-            FMcnt = FMcnt + 1
+            TRY_CT = TRY_CT + 1
 
         Next
 
@@ -990,12 +990,12 @@ ByVal lpString As String, ByVal lpFileName As String) As Integer
 
             End If
 
-            If FMcnt = 3 Then
+            If TRY_CT = 3 Then
                 subBtnOkErr()
 
                 Exit Sub
             End If
-            FMcnt = FMcnt + 1
+            TRY_CT = TRY_CT + 1
 
         Next
 

@@ -472,7 +472,7 @@ Public Class frmProductCheck
         End If
 
         ' R_FIRM_VER is two digits, shown as "1.4" for "14". "10" and "11" read point 1 in one
-        ' call. Newer versions read it in R_TITEN1_CT_20 numbered chunks. Versions below "10" skip
+        ' call. Newer versions read it in R_TITEN1_CT_20 numbered characters. Versions below "10" skip
         ' point 1. CInt throws if the text is not numeric.
         If frmMain.FM_SD.R_FIRM_VER = "10" Or frmMain.FM_SD.R_FIRM_VER = "11" Then
 
@@ -502,10 +502,10 @@ Public Class frmProductCheck
 
             stiten1 = ""
             s = ""
-            ' A count of 0 reads no chunks and shows an empty point 1.
+            ' A count of 0 reads no characters and shows an empty point 1.
             For lng1 = 1 To CLng(frmMain.FM_SD.R_TITEN1_CT_20)
 
-                ' The chunk number is always two digits, so 7 becomes "07".
+                ' The position is always two digits, so 7 becomes "07".
                 If lng1 < 10 Then
                     s = "0" & CStr(lng1)
                 Else

@@ -17,11 +17,11 @@ Partial Public Class frmSettingDetail
         Dim ROW_TIME As DateTime
         Dim STR_WORK2 As String
         Dim STR_WORK3 As String
-        Dim STR_DATA_DATE() As DateTime
+        Dim KIJUN_DATE() As DateTime
 
-        Dim DAY_COUNT As Integer
+        Dim KIJUN_CT As Integer
         Dim KIJUN_TEMP() As String
-        Dim DAY_DATA() As String
+        Dim KIJUN_PRESS() As String
         Dim DAY_START As DateTime
         Dim DAY_STOP As DateTime
         Dim DELTA_TIME As TimeSpan
@@ -110,13 +110,13 @@ Partial Public Class frmSettingDetail
                 TM_STOP_DATE = TM_START_DATE.AddHours(Replace(CORRECTION_ARRAY(5)(1), "hour", "") * (R_MES_CT - 1))
             End If
 
-            '基準大気圧データCsv読み込み後 DAY_COUNT :基準大気圧配列数を格納
-            DAY_COUNT = (Trim(CORRECTION_ARRAY(11)(1)))
+            '基準大気圧データCsv読み込み後 KIJUN_CT :基準大気圧配列数を格納
+            KIJUN_CT = (Trim(CORRECTION_ARRAY(11)(1)))
 
             '測定データ数分の配列を設定
-            ReDim KIJUN_TEMP(DAY_COUNT - 1)
-            ReDim DAY_DATA(DAY_COUNT - 1)
-            ReDim STR_DATA_DATE(DAY_COUNT - 1)
+            ReDim KIJUN_TEMP(KIJUN_CT - 1)
+            ReDim KIJUN_PRESS(KIJUN_CT - 1)
+            ReDim KIJUN_DATE(KIJUN_CT - 1)
             ' These arrays are indexed by row in the output loop, so datasu must not exceed
             ' R_MES_CT.
             ReDim PRESS_CALC_DATA(CInt(R_MES_CT) - 1)
@@ -140,12 +140,12 @@ Partial Public Class frmSettingDetail
 
             Next
 
-            STR_DATA_DATE(0) = TM_START_DATE
+            KIJUN_DATE(0) = TM_START_DATE
             '基準大気圧データのcsvデータを変換日付データへ格納
-            For varIdxI = 0 To DAY_COUNT - 1
+            For varIdxI = 0 To KIJUN_CT - 1
 
-                STR_DATA_DATE(varIdxI) = (CORRECTION_ARRAY(15 + varIdxI)(1) & " " & CORRECTION_ARRAY(15 + varIdxI)(2))
-                DAY_DATA(varIdxI) = CORRECTION_ARRAY(15 + varIdxI)(4)
+                KIJUN_DATE(varIdxI) = (CORRECTION_ARRAY(15 + varIdxI)(1) & " " & CORRECTION_ARRAY(15 + varIdxI)(2))
+                KIJUN_PRESS(varIdxI) = CORRECTION_ARRAY(15 + varIdxI)(4)
                 KIJUN_TEMP(varIdxI) = CORRECTION_ARRAY(15 + varIdxI)(3)
 
             Next
@@ -156,8 +156,8 @@ Partial Public Class frmSettingDetail
                 '開始日時より、基準大気が過去である場合 基準大気データの最新値を適用
 
                 For varIdxI = 0 To CInt(R_MES_CT) - 1
-                    DELTA_AIR(varIdxI) = PRESS_CALC_DATA(varIdxI) - DAY_DATA(DAY_COUNT - 1)
-                    KIJUN_ATU_DATA(varIdxI) = DAY_DATA(DAY_COUNT - 1)
+                    DELTA_AIR(varIdxI) = PRESS_CALC_DATA(varIdxI) - KIJUN_PRESS(KIJUN_CT - 1)
+                    KIJUN_ATU_DATA(varIdxI) = KIJUN_PRESS(KIJUN_CT - 1)
                     frmMain.FM_SDIG.pgbSave.Value = frmMain.FM_SDIG.pgbSave.Value + 1
                 Next
 
@@ -166,8 +166,8 @@ Partial Public Class frmSettingDetail
                 '停止日時より、基準大気が未来である場合 基準大気データの最古のデータを適用
 
                 For varIdxI = 0 To CInt(R_MES_CT) - 1
-                    DELTA_AIR(varIdxI) = PRESS_CALC_DATA(varIdxI) - DAY_DATA(0)
-                    KIJUN_ATU_DATA(varIdxI) = DAY_DATA(0)
+                    DELTA_AIR(varIdxI) = PRESS_CALC_DATA(varIdxI) - KIJUN_PRESS(0)
+                    KIJUN_ATU_DATA(varIdxI) = KIJUN_PRESS(0)
                     frmMain.FM_SDIG.pgbSave.Value = frmMain.FM_SDIG.pgbSave.Value + 1
                 Next
 
@@ -178,32 +178,32 @@ Partial Public Class frmSettingDetail
                 For varIdxI = 0 To CInt(R_MES_CT) - 1
 
                     '取得するデータの数が１個の場合
-                    If DAY_COUNT = 1 Then
+                    If KIJUN_CT = 1 Then
 
-                        KIJUN_ATU_DATA(varIdxI) = DAY_DATA(0)
+                        KIJUN_ATU_DATA(varIdxI) = KIJUN_PRESS(0)
 
                     Else
 
                         '測定データの時刻に最も近い基準大気圧データを選択する
-                        DELTA_TIME = ARR_DELTA_PRESS_DATE(varIdxI) - STR_DATA_DATE(0)
+                        DELTA_TIME = ARR_DELTA_PRESS_DATE(varIdxI) - KIJUN_DATE(0)
 
                         ' Walks the reference readings in order and stops once the distance starts
                         ' to grow, taking the previous reading, so reference times must be
                         ' ascending. Example: a sample at 10:07 against 10:00, 10:05 and 10:10
                         ' gives distances 7, 2 and 3 minutes, so 10:05 is used.
-                        For VAR_IDX_K = 0 To DAY_COUNT - 1
+                        For VAR_IDX_K = 0 To KIJUN_CT - 1
 
-                            DELTA_TIME = ARR_DELTA_PRESS_DATE(varIdxI) - STR_DATA_DATE(VAR_IDX_K)
+                            DELTA_TIME = ARR_DELTA_PRESS_DATE(varIdxI) - KIJUN_DATE(VAR_IDX_K)
 
                             '時刻が一致する位置で終了
-                            If ARR_DELTA_PRESS_DATE(varIdxI) = STR_DATA_DATE(VAR_IDX_K) Then
-                                KIJUN_ATU_DATA(varIdxI) = DAY_DATA(VAR_IDX_K)
+                            If ARR_DELTA_PRESS_DATE(varIdxI) = KIJUN_DATE(VAR_IDX_K) Then
+                                KIJUN_ATU_DATA(varIdxI) = KIJUN_PRESS(VAR_IDX_K)
                                 Exit For
                             ElseIf VAR_IDX_K > 0 Then
                                 '差分が大きくなった場合は直前のデータを適用
                                 If Math.Abs(DELTA_TIME.TotalMinutes) > WORK_DEFF Then
 
-                                    KIJUN_ATU_DATA(varIdxI) = DAY_DATA(VAR_IDX_K - 1)
+                                    KIJUN_ATU_DATA(varIdxI) = KIJUN_PRESS(VAR_IDX_K - 1)
                                     Exit For
                                 End If
 
@@ -214,9 +214,9 @@ Partial Public Class frmSettingDetail
                             WORK_DEFF = Math.Abs(DELTA_TIME.TotalMinutes)
 
                             ' No reading got farther away, so the newest reading is used.
-                            If VAR_IDX_K = (DAY_COUNT - 1) Then
+                            If VAR_IDX_K = (KIJUN_CT - 1) Then
 
-                                KIJUN_ATU_DATA(varIdxI) = DAY_DATA(DAY_COUNT - 1)
+                                KIJUN_ATU_DATA(varIdxI) = KIJUN_PRESS(KIJUN_CT - 1)
 
                             End If
                         Next

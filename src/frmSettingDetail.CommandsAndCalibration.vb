@@ -206,7 +206,7 @@ Partial Public Class frmSettingDetail
         timNowTimer.Enabled = True
         RS232_REC_END_FLAG = False
         timDsOn.Enabled = False
-        srlSenserIni()
+        srlSenserInit()
         BAT_BUTTON_FLAG = False
     End Sub
 
@@ -707,30 +707,28 @@ Partial Public Class frmSettingDetail
         ' result to a whole number first.
         hexCount = Hex(volt / (VREF / 65535))
 
-        Dim cHex0 As String
-        Dim cHex1 As String
+        Dim hexLow As String
+        Dim hexHigh As String
 
         Dim reqRet As String
 
-        ' Here cHex1 holds the high byte and cHex0 the low byte. This is the reverse of the naming
-        ' in fncScaleHW and fncVrefW.
         If Len(hexCount) = 4 Then
-            cHex0 = hexCount.Substring(2, 2)
-            cHex1 = hexCount.Substring(0, 2)
+            hexLow = hexCount.Substring(2, 2)
+            hexHigh = hexCount.Substring(0, 2)
         ElseIf Len(hexCount) = 3 Then
-            cHex0 = hexCount.Substring(1, 2)
-            cHex1 = "0" & hexCount.Substring(0, 1)
+            hexLow = hexCount.Substring(1, 2)
+            hexHigh = "0" & hexCount.Substring(0, 1)
         ElseIf Len(hexCount) = 2 Then
-            cHex0 = hexCount.Substring(0, 2)
-            cHex1 = "00"
+            hexLow = hexCount.Substring(0, 2)
+            hexHigh = "00"
         ElseIf Len(hexCount) = 1 Then
-            cHex0 = "0" & hexCount.Substring(0, 1)
-            cHex1 = "00"
+            hexLow = "0" & hexCount.Substring(0, 1)
+            hexHigh = "00"
 
         End If
 
         ' High byte goes out as DAT1 and low byte as DAT2, so 1F4 is sent as 01 F4.
-        reqRet = fncCmdSend(HEX_STX, HEX_ZERO_N_W, cHex1, cHex0, "00", REC_DATA_BYTE)
+        reqRet = fncCmdSend(HEX_STX, HEX_ZERO_N_W, hexHigh, hexLow, "00", REC_DATA_BYTE)
         If reqRet <> "OK" Then Return reqRet
 
         Dim reqRech As String
@@ -744,7 +742,7 @@ Partial Public Class frmSettingDetail
         readBack = Mid(readBack, 1, 4)
         ' The read-back must echo the same four hex characters. Only then is the reply converted
         ' and kept in W_ZERO_AD.
-        If cHex1 & cHex0 = readBack Then
+        If hexHigh & hexLow = readBack Then
             W_ZERO_AD = fncStr16bitToDbl(REC_232C_DATA)
             Return "OK"
         Else
@@ -790,27 +788,27 @@ Partial Public Class frmSettingDetail
         ' Same 16-bit conversion and byte order as fncZeroNW.
         hexCount = Hex(volt / (VREF / 65535))
 
-        Dim cHex0 As String
-        Dim cHex1 As String
+        Dim hexLow As String
+        Dim hexHigh As String
 
         Dim reqRet As String
 
         If Len(hexCount) = 4 Then
-            cHex0 = hexCount.Substring(2, 2)
-            cHex1 = hexCount.Substring(0, 2)
+            hexLow = hexCount.Substring(2, 2)
+            hexHigh = hexCount.Substring(0, 2)
         ElseIf Len(hexCount) = 3 Then
-            cHex0 = hexCount.Substring(1, 2)
-            cHex1 = "0" & hexCount.Substring(0, 1)
+            hexLow = hexCount.Substring(1, 2)
+            hexHigh = "0" & hexCount.Substring(0, 1)
         ElseIf Len(hexCount) = 2 Then
-            cHex0 = hexCount.Substring(0, 2)
-            cHex1 = "00"
+            hexLow = hexCount.Substring(0, 2)
+            hexHigh = "00"
         ElseIf Len(hexCount) = 1 Then
-            cHex0 = "0" & hexCount.Substring(0, 1)
-            cHex1 = "00"
+            hexLow = "0" & hexCount.Substring(0, 1)
+            hexHigh = "00"
 
         End If
 
-        reqRet = fncCmdSend(HEX_STX, HEX_SPAN_N_W, cHex1, cHex0, "00", REC_DATA_BYTE)
+        reqRet = fncCmdSend(HEX_STX, HEX_SPAN_N_W, hexHigh, hexLow, "00", REC_DATA_BYTE)
         If reqRet <> "OK" Then Return reqRet
 
         Dim reqRech As String
@@ -822,7 +820,7 @@ Partial Public Class frmSettingDetail
         readBack = REC_232C_DATA
 
         readBack = Mid(readBack, 1, 4)
-        If cHex1 & cHex0 = readBack Then
+        If hexHigh & hexLow = readBack Then
             W_SPAN_AD = fncStr16bitToDbl(REC_232C_DATA)
             Return "OK"
         Else

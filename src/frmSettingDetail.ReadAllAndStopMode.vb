@@ -8,7 +8,7 @@ Partial Public Class frmSettingDetail
     Private Sub btnSenserSettingRead_Click(sender As Object, e As EventArgs) Handles btnSenserSettingRead.Click
         Dim DUM As String = ""
 
-        Dim RTC_SET_DATE As String
+        Dim WK_TEXT As String
         Dim SET_TIME As String
 
         Dim START_TIME_H As String
@@ -97,16 +97,16 @@ Partial Public Class frmSettingDetail
                 Exit Sub
             End If
             SOUTEN = ""
-            ' Indexes start at 1 and are zero-padded: 1 becomes "01", 12 stays "12". RTC_SET_DATE
-            ' is only a scratch string here. A count of zero leaves the result empty.
+            ' Indexes start at 1 and are zero-padded: 1 becomes "01", 12 stays "12". A count of zero
+            ' leaves the result empty.
             For LOOP_CT = 1 To R_TITEN1_CT_20
                 If LOOP_CT < 10 Then
-                    RTC_SET_DATE = "0" & LOOP_CT
+                    WK_TEXT = "0" & LOOP_CT
                 Else
-                    RTC_SET_DATE = LOOP_CT
+                    WK_TEXT = LOOP_CT
                 End If
 
-                DUM = fncTiten1_Now_20R(RTC_SET_DATE)
+                DUM = fncTiten1_Now_20R(WK_TEXT)
                 If DUM = "OK" Then
                     SOUTEN += R_TITEN1_20_1
                 Else
@@ -407,9 +407,9 @@ Partial Public Class frmSettingDetail
         'R_MES_START_DATE
         DUM = fncMesStartDateNowR()
         If DUM = "OK" Then
-            ' RTC_SET_DATE is reused to hold the start date until the start time arrives; the
-            ' label then shows "date time".
-            RTC_SET_DATE = R_MES_START_DATE
+            ' WK_TEXT holds the start date until the start time arrives; the label then shows
+            ' "date time".
+            WK_TEXT = R_MES_START_DATE
 
             '基本設定にある時分
             'R_MES_START_TIME
@@ -421,7 +421,7 @@ Partial Public Class frmSettingDetail
 
         DUM = fncMesStartTimeNowR()
         If DUM = "OK" Then
-            lblMesureStart.Text = RTC_SET_DATE & " " & R_MES_START_TIME
+            lblMesureStart.Text = WK_TEXT & " " & R_MES_START_TIME
         Else
             lblMesureStart.Text = DUM
             btnSenserSettingRead.Enabled = True
@@ -434,7 +434,7 @@ Partial Public Class frmSettingDetail
             'R_MES_STOP_DATE
             DUM = fncMesStopDateNowR()
             If DUM = "OK" Then
-                RTC_SET_DATE = R_MES_STOP_DATE
+                WK_TEXT = R_MES_STOP_DATE
 
                 '基本設定にある時分
                 'R_MES_STOP_TIME
@@ -445,7 +445,7 @@ Partial Public Class frmSettingDetail
             End If
             DUM = fncMesStopTimeNowR()
             If DUM = "OK" Then
-                lblMesureStop.Text = RTC_SET_DATE & " " & R_MES_STOP_TIME
+                lblMesureStop.Text = WK_TEXT & " " & R_MES_STOP_TIME
             Else
                 lblMesureStop.Text = DUM
                 btnSenserSettingRead.Enabled = True
@@ -718,8 +718,7 @@ Partial Public Class frmSettingDetail
         End If
         OKNG1 = fncCmdSend(HEX_STX, HEX_STOP_DATA_CT_R, "00", "00", "00", REC_DATA_BYTE)
         If OKNG1 <> "OK" Then
-            DUM = OKNG1
-            fncStopDataW = DUM
+            fncStopDataW = OKNG1
             Exit Function
         End If
         OKNG1 = REC_232C_DATA

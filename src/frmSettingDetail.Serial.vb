@@ -513,7 +513,7 @@ Partial Public Class frmSettingDetail
     ''' 1200 baud, 8N1, no handshake, DTR low. This matches the rate fncBaudrateCheck starts from.
     ''' ReadTimeout -1 never blocks here, because ReadByte is called only while bytes are waiting.
     ''' </summary>
-    Public Sub srlSenserIni()
+    Public Sub srlSenserInit()
 
         srlSenser.BaudRate = 1200
         srlSenser.DataBits = 8

@@ -735,7 +735,7 @@ Partial Public Class frmSettingDetail
     ''-------------------------------------------------------------------------
     ''指定時間停止回数(R)
     Public Function fncStopDataR() As String
-        Dim DUM As String, DUM1 As String
+        Dim DUM1 As String
         Dim OKNG As String
 
         OKNG = fncCmdSend(HEX_STX, HEX_STOP_DATA_CT_R, "00", "00", "00", REC_DATA_BYTE)
